@@ -1,0 +1,232 @@
+using System;
+using Microsoft.VisualBasic;
+using System.Windows.Forms;
+using Microsoft.Win32;
+using System.Data.SqlClient;
+using Microsoft.VisualBasic.CompilerServices;
+
+namespace 学科マスタメンテナンス
+{
+    public partial class Form1
+    {
+        public Form1()
+        {
+            // Handlers are attached before the controls exist. This works because Load only fires
+            // when the form is shown.
+            Load += Form1_Load;
+            Closed += Form1_Closed;
+            InitializeComponent();
+        }
+
+        private void Form1_Load(object sender, EventArgs e)
+        {
+            try
+            {
+                // SQL サーバに接続
+                // レジストリー情報取得
+                RegistryKey regkey;
+                // OpenSubKey returns null when the key is missing. GetValue then throws, and the
+                // catch below reports it and disables both buttons.
+                regkey = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
+                Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
+                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "ENCRYPTION_KEY_PLACEHOLDER");
+                // The decrypted password is put in place of the marker text in the stored
+                // connection string. If the marker is absent, the string is used unchanged.
+                Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);
+                regkey.Close();
+                Module1.Cn.ConnectionString = Module1.DB_Cnnect;
+                Module1.Cn.Open();
+
+                // データを取得する
+
+                {
+                    var withBlock = Module1.Cn.CreateCommand();
+                    withBlock.CommandText = "SELECT * FROM m_gakka";
+                    SqlDataReader dr = withBlock.ExecuteReader();
+                    // Disposing the command leaves the reader open. The connection cannot run
+                    // another command until dr.Close below.
+                    withBlock.Dispose();
+
+                    // リストボックスにデータを入れる
+                    var lin = string.Empty;
+                    ListBox1.Items.Clear();
+                    while (dr.Read())
+                    {
+                        lin = "";
+                        // The format is the two-character ID, two spaces, then the name.
+                        // ListBox1_SelectedIndexChanged cuts lines at positions 2 and 4, so both
+                        // places must change together.
+                        lin = lin + dr["gakkaid"].ToString() + "  ";
+                        lin = lin + dr["g_name"].ToString();
+                        ListBox1.Items.Add(lin);
+                    }
+
+                    // データが見えないところに飛んでしまう
+                    ListBox1.SelectedIndex = -1;
+                    dr.Close();
+                }
+                // エラー発生から回復したときの対処
+                Button2.Enabled = false;
+            }
+            catch (Exception ex)
+            {
+                ProjectData.SetProjectError(ex);
+                var Message = ex.Message;
+                MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + Message, "学生管理システム");
+                // With the connection unopened, both buttons stay disabled so no handler uses it.
+                Button1.Enabled = false;
+                Button2.Enabled = false;
+                ProjectData.ClearProjectError();
+            }
+        }
+
+        private void Button1_Click(object sender, EventArgs e)
+        {
+            // IDが２文字か
+            if (Strings.Len(TextBox1.Text) != 2)
+            {
+                MessageBox.Show("学科IDは、２文字入力してください。", "学科マスタメンテナンス");
+                return;
+            }
+
+            // 学科名未記入のチェック
+            if (Strings.Len(TextBox2.Text) == 0)
+            {
+                MessageBox.Show("学科名に文字入力してください。", "学科マスタメンテナンス");
+                return;
+            }
+
+            // 登録処理
+            {
+                // One command is reused for the lookup, then the update or insert, then the
+                // reload. The reader must be closed before each further command on the shared
+                // connection. @gakkaid stays bound throughout, and @g_name is added once in
+                // whichever branch runs.
+                var withBlock = Module1.Cn.CreateCommand();
+                withBlock.CommandText = "SELECT * FROM m_gakka WHERE gakkaid = @gakkaid";
+                withBlock.Parameters.AddWithValue("@gakkaid", TextBox1.Text);
+                SqlDataReader myreader = withBlock.ExecuteReader();
+
+                // 変更の有無を確認
+                if (myreader.Read())
+                {
+                    myreader.Close();
+                    withBlock.CommandText = "UPDATE  m_gakka SET g_name = @g_name WHERE gakkaid = @gakkaid";
+                    withBlock.Parameters.AddWithValue("@g_name", TextBox2.Text);
+                    withBlock.ExecuteNonQuery();
+                }
+
+                // 新規変更をチェック
+                else
+                {
+                    // 新規登録
+                    myreader.Close();
+                    withBlock.CommandText = "INSERT INTO m_gakka (gakkaid,g_name) VALUES (@gakkaid, @g_name)";
+                    withBlock.Parameters.AddWithValue("@g_name", TextBox2.Text);
+                    // Only insert errors, such as a duplicate or oversized ID, are caught and
+                    // shown. An update error propagates out of the handler.
+                    try
+                    {
+                        withBlock.ExecuteNonQuery();
+                    }
+                    catch (Exception ex)
+                    {
+                        ProjectData.SetProjectError(ex);
+                        var Message = ex.Message;
+                        MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + Message, "データ入力");
+                        ProjectData.ClearProjectError();
+                    }
+                }
+
+                // テーブルを取得
+                withBlock.Dispose();
+                myreader.Close();
+                // The list is reloaded whether the insert succeeded or was reported as failed.
+                withBlock.CommandText = "SELECT * FROM m_gakka";
+                myreader = withBlock.ExecuteReader();
+                withBlock.Dispose();
+
+                // リストボックスにデータを入れる
+                var lin = string.Empty;
+                ListBox1.Items.Clear();
+                while (myreader.Read())
+                {
+                    lin = "";
+                    lin = lin + myreader["gakkaid"].ToString() + "  ";
+                    lin = lin + myreader["g_name"].ToString();
+                    ListBox1.Items.Add(lin);
+                }
+
+                // データが見えないところに飛んでしまう
+                ListBox1.SelectedIndex = -1;
+                myreader.Close();
+            }
+            Button2.Enabled = false;
+        }
+
+        private void Button2_Click(object sender, EventArgs e)
+        {
+            // 削除処理
+            if (ListBox1.SelectedIndex >= 0)
+            {
+                var withBlock = Module1.Cn.CreateCommand();
+                withBlock.CommandText = "DELETE FROM m_gakka WHERE gakkaid = @gakkaid";
+                // The row removed is the ID in TextBox1. Selecting a line fills TextBox1 with that
+                // ID, but the user may have edited it since.
+                withBlock.Parameters.AddWithValue("@gakkaid", TextBox1.Text);
+                withBlock.ExecuteNonQuery();
+
+                // テーブルを取得
+                withBlock.CommandText = "SELECT * FROM m_gakka";
+                SqlDataReader myreader = withBlock.ExecuteReader();
+                withBlock.Dispose();
+
+                // リストボックスにデータを入れる
+                var lin = string.Empty;
+                ListBox1.Items.Clear();
+                while (myreader.Read())
+                {
+                    lin = "";
+                    lin = lin + myreader["gakkaid"].ToString() + "  ";
+                    lin = lin + myreader["g_name"].ToString();
+                    ListBox1.Items.Add(lin);
+                }
+
+                // データが見えないところに飛んでしまう
+                ListBox1.SelectedIndex = -1;
+                myreader.Close();
+            }
+
+            // 動作の完了
+            Button2.Enabled = false;
+            TextBox1.Text = "";
+            TextBox2.Text = "";
+        }
+
+        private void ListBox1_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            // Enabled here is the form's own property, so Delete becomes available whenever the
+            // form is enabled, even when the selection is cleared.
+            Button2.Enabled = Enabled;
+            if (ListBox1.SelectedIndex != -1)
+            {
+                // 選んだものを表示して修正
+                string line = ListBox1.SelectedItem.ToString();
+                // For example, "A1  Nursing" gives ID "A1" and name "Nursing". A line shorter than
+                // 4 characters would throw in Substring.
+                TextBox1.Text = line.Substring(0, 2);      // 左から２桁
+                line = ListBox1.SelectedItem.ToString();
+                TextBox2.Text = line.Substring(4, checked(Strings.Len(line) - 4)); // ５文字目から最後まで
+            }
+        }
+
+        /// <summary>
+        /// Closing the shared connection here ends the session opened in Form1_Load.
+        /// </summary>
+        private void Form1_Closed(object sender, EventArgs e)
+        {
+            // データベースを閉じる
+            Module1.Cn.Close();
+        }
+    }
+}

@@ -7,7 +7,7 @@ Imports System.Security.Cryptography
 ''' <summary>
 ''' Module1 holds the connection shared by Form1 and the encryption used for the registry password.
 ''' </summary>
-Module Module1
+Public Module Module1
     '接続コマンドセット
     Public Cn As New SqlClient.SqlConnection()         'コネクション準備
     '接続文字列（レジストリーより）

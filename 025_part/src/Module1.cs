@@ -11,7 +11,7 @@ namespace 学科マスタメンテナンス
     /// Shared state for the form: the connection string, the decrypted password and one connection
     /// that every handler reuses.
     /// </summary>
-    static class Module1
+    public static class Module1
     {
 
         public static string DB_Cnnect;                           // 接続文字列

@@ -1,0 +1,12 @@
+namespace 年次処理.My
+{
+    // My.Application and My.Computer of VB's My template, which MyProject.Designer.cs and
+    // MyProject.2.Designer.cs hand out.
+    internal sealed partial class MyApplication : Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase
+    {
+    }
+
+    internal sealed partial class MyComputer : Microsoft.VisualBasic.Devices.Computer
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace 年次処理
+{
+    /// <summary>The program's start: it runs Form1.</summary>
+    static class Program
+    {
+        [System.STAThread]
+        static void Main() => System.Windows.Forms.Application.Run(new Form1());
+    }
+}

@@ -1,0 +1,31 @@
+#!/bin/bash
+# Prepares this Linux host (as root, idempotent) to build and run the programs: Debian packages,
+# the ja_JP.UTF-8 locale, the MS font alias (fonts.conf), CUPS with the cups-pdf printer as
+# default printer, and Xvfb on :99 when DISPLAY is unset or :99 is not running.
+set -e
+cd "$(dirname "$0")"
+PKGS="mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
+if ! dpkg -s $PKGS >/dev/null 2>&1; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PKGS >/dev/null
+fi
+if ! locale -a | grep -qi '^ja_JP.utf8$'; then
+  sed -i 's/^# *ja_JP.UTF-8/ja_JP.UTF-8/' /etc/locale.gen
+  locale-gen >/dev/null
+fi
+if ! cmp -s fonts.conf /etc/fonts/conf.d/00-ms-fonts.conf; then
+  cp fonts.conf /etc/fonts/conf.d/00-ms-fonts.conf
+  fc-cache -f >/dev/null
+fi
+if ! lpstat -r 2>/dev/null | grep -q 'is running'; then
+  cupsd
+  for i in $(seq 50); do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 0.2; done
+fi
+if ! lpstat -p PDF >/dev/null 2>&1; then
+  lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o media=A4 2>/dev/null
+  lpadmin -d PDF
+fi
+if [ "${DISPLAY:-:99}" = ":99" ] && [ ! -e /tmp/.X11-unix/X99 ]; then
+  setsid Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 < /dev/null &
+  for i in $(seq 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.2; done
+fi

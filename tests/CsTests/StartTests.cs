@@ -22,6 +22,7 @@ namespace CsTests
         [MemberData(nameof(Programs), DisableDiscoveryEnumeration = true)]
         public void WindowOpensWithItsLoadError(Type mainForm, string title)
         {
+            Db.Forget();
             string shown = null;
             Ui.Program(mainForm, f => shown = f.Text);
             Assert.Equal(title, shown);

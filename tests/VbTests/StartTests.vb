@@ -33,6 +33,7 @@ Public Class StartTests
     <Theory>
     <MemberData(NameOf(Programs), DisableDiscoveryEnumeration:=True)>
     Public Sub WindowOpensWithItsLoadError(mainForm As Type, title As String)
+        Db.Forget()
         Dim shown As String = Nothing
         Ui.Program(mainForm, Sub(f) shown = f.Text)
         Assert.Equal(title, shown)
@@ -41,6 +42,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub ConnectionSetupOpensWithItsDefaults()
+        Db.Forget()
         Dim address As String = Nothing
         Ui.Program(GetType(DB接続文字列作成.Form1), Sub(f) address = Ui.Get(Of TextBox)(f, "TextBox1").Text)
         Assert.Equal("127.0.0.1", address)

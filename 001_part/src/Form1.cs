@@ -98,7 +98,7 @@ namespace 年次処理
                 var regkey = Registry.CurrentUser.OpenSubKey(@"software\jalmetra\学生管理システム");
                     // レジストリから接続文字列を作成
                 Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
-                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "YOUR_ENCRYPTION_KEY");
+                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
                 // The stored connection string carries a placeholder that is swapped for the
                 // decrypted password here, so the plain password exists only in memory.
                 Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);

@@ -48,7 +48,7 @@ Public Class Form1
              "software\jalmetra\学生管理システム")
 
             DB_Cnnect = regkey.GetValue("SQL_CN")
-            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "<DECRYPTION_KEY>")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
 
             ' The password must be decrypted and put into the connection string before Cn.Open;
             ' the stored string only carries a marker in its place.

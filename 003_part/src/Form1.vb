@@ -21,7 +21,7 @@ Public Class Form1
             ' below disables the buttons.
             Dim regkey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             DB_Cnnect = DirectCast(regkey.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "<PASSWORD_KEY>")
+            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
             ' The stored connection string holds the marker "[**********]" where the password
             ' goes. The value read from SQL_PASSWORD passes through DC_password before it is
             ' spliced in.

@@ -9,7 +9,7 @@ Public Class Form1
             regkey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             DB_Cnnect = regkey.GetValue("SQL_CN") 'データベースのパス
             ' The registry value must be Base64 produced by EC_password with the same key.
-            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "<DECRYPTION_KEY>")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder that is replaced with the decrypted
             ' password.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

@@ -33,7 +33,7 @@ namespace 学生住所ファイル入力
 				Module1.DB_Cnnect = SC;
 				// パスワードは暗号化されているので復号化して接続文字列に挿入する
 				SC = (string)rK.GetValue("SQL_PASSWORD");
-				Module1.DB_Password = Module1.DC_password(SC, "YOUR_DECRYPTION_KEY");
+				Module1.DB_Password = Module1.DC_password(SC, "a1b2c3d4e5f6g7");
 				// The decrypted password takes the place of the marker inside the stored
 				// connection string, so the registry value must contain that exact marker.
 				Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);

@@ -36,7 +36,7 @@ Public Class Form1
             ' If the registry key is absent, key is Nothing and this line throws. The Catch below
             ' then disables every button.
             DB_Cnnect = key.GetValue("SQL_CN")                                          '接続文字列
-            DB_Password = DC_password(key.GetValue("SQL_PASSWORD"), "<PASSWORD_KEY>")   'パスワード
+            DB_Password = DC_password(key.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")   'パスワード
             ' The connection string holds a placeholder that is replaced with the password read
             ' from the registry.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

@@ -13,7 +13,7 @@ Public Class Form1
             ' If the registry key is absent, RK is Nothing and the next access throws. The Catch
             ' below reports this and leaves Button1 disabled.
             DB_Cnnect = DirectCast(RK.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(RK.GetValue("SQL_PASSWORD"), String), "YOUR_PASSWORD_KEY")
+            DB_Password = DC_password(DirectCast(RK.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder that is replaced by the value
             ' returned from DC_password.
             DB_Cnnect = (DB_Cnnect.Replace("[**********]", DB_Password))

@@ -13,7 +13,7 @@ Public Class Form1
             DB_Cnnect = CType(MyKey.GetValue("SQL_CN"), String)
             ' This password must equal the one given to EC_password when SQL_PASSWORD was written;
             ' otherwise decryption fails and the form stays disabled.
-            DB_Password = DC_password((CType(MyKey.GetValue("SQL_PASSWORD"), String)), "YOUR_DECRYPTION_PASSWORD")
+            DB_Password = DC_password((CType(MyKey.GetValue("SQL_PASSWORD"), String)), "a1b2c3d4e5f6g7")
             ' SQL_CN holds the marker "[**********]" where the password goes. If the marker is
             ' absent the string is used unchanged.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

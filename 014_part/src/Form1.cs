@@ -884,7 +884,7 @@ namespace 履修パターン設定
                 // obj null and is reported through the catch below.
                 obj = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
                 Module1.DB_Cnnect = (string)obj.GetValue("SQL_CN");
-                Module1.DB_Password = Module1.DC_password((string)obj.GetValue("SQL_PASSWORD"), "PASSWORD_KEY_PLACEHOLDER");
+                Module1.DB_Password = Module1.DC_password((string)obj.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
                 // The stored connection string carries a placeholder that is replaced with the
                 // decoded password before connecting.
                 Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);

@@ -24,7 +24,7 @@ Public Class Form1
             regkey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
 
             DB_Cnnect = regkey.GetValue("SQL_CN")
-            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "YOUR_PASSWORD_KEY")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
 
             ' The placeholder in the stored connection string is replaced with the decoded
             ' password before connecting.

@@ -13,7 +13,7 @@ Public Class Form1
 
             'パスワード復号化
 
-            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "ENCRYPTION_KEY_PLACEHOLDER")
+            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
 
             ' The stored connection string holds a bracketed marker where the password goes. It
             ' must contain that exact text, or the decrypted password is never inserted.

@@ -22,7 +22,7 @@ Public Class Form1
             R = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             DB_Cnnect = CType(R.GetValue("SQL_CN"), String)
             'レジストリーから復号化パスワードを取得
-            DB_Password = DC_password(CType(R.GetValue("SQL_PASSWORD"), String), "YOUR_ENCRYPTION_PASSWORD")
+            DB_Password = DC_password(CType(R.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
             'パスワードを接続文字列に格納
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
             R.Close()

@@ -34,7 +34,7 @@ Public Class Form1
             ' If the key is missing, rk is Nothing and this line throws. The Catch below shows the
             ' message and leaves Button1 disabled.
             DB_Cnnect = DirectCast(rk.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(rk.GetValue("SQL_PASSWORD"), String), "<PASSWORD_KEY>")
+            DB_Password = DC_password(DirectCast(rk.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder token, and the password stored
             ' separately is substituted for it here.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

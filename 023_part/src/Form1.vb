@@ -32,7 +32,7 @@ Public Class Form1
             Dim regkey As RegistryKey = Registry.CurrentUser.OpenSubKey(
             "software\jalmetra\学生管理システム")
             DB_Cnnect = regkey.GetValue("SQL_CN")
-            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "YOUR_ENCRYPTION_PASSWORD")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds this token where the password goes. The decrypted
             ' password replaces it before the connection opens.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

@@ -9,7 +9,7 @@ Public Class Form1
             ' OpenSubKey returns Nothing when the key is missing, so this throws into the Catch
             ' below, which disables both buttons.
             DB_Cnnect = CType(reg.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(CType(reg.GetValue("SQL_PASSWORD"), String), "<PASSWORD_DECRYPTION_KEY>")
+            DB_Password = DC_password(CType(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
             ' The stored connection string carries the placeholder "[**********]", which is
             ' swapped for the decrypted password only here in memory.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

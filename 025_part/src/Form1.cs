@@ -29,7 +29,7 @@ namespace 学科マスタメンテナンス
                 // catch below reports it and disables both buttons.
                 regkey = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
                 Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
-                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "ENCRYPTION_KEY_PLACEHOLDER");
+                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
                 // The decrypted password is put in place of the marker text in the stored
                 // connection string. If the marker is absent, the string is used unchanged.
                 Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);

@@ -10,7 +10,7 @@ Public Class Form1
             ky = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             DB_Cnnect = CStr(ky.GetValue("SQL_CN"))
 
-            DB_Password = DC_password(CStr(ky.GetValue("SQL_PASSWORD")), "YOUR_PASSWORD_KEY")
+            DB_Password = DC_password(CStr(ky.GetValue("SQL_PASSWORD")), "a1b2c3d4e5f6g7")
             ' The decoded password replaces the placeholder token in the stored connection string.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
             ky.Close()

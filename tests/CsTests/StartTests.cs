@@ -5,7 +5,7 @@ namespace CsTests
 {
     /// <summary>
     /// Each C# program starts from its own entry point and opens its window; with no settings in
-    /// the registry its Load shows its own error box.
+    /// the registry its Load shows its own error box; once 026 has registered the connection, none does.
     /// </summary>
     public class StartTests
     {
@@ -27,6 +27,17 @@ namespace CsTests
             Ui.Program(mainForm, f => shown = f.Text);
             Assert.Equal(title, shown);
             Assert.StartsWith("次のエラーが発生したため", Assert.Single(Ui.Messages));
+        }
+
+        [Theory]
+        [MemberData(nameof(Programs), DisableDiscoveryEnumeration = true)]
+        public void WindowOpensWithoutErrorOnceRegistered(Type mainForm, string title)
+        {
+            Db.Register();
+            string shown = null;
+            Ui.Program(mainForm, f => shown = f.Text);
+            Assert.Equal(title, shown);
+            Assert.Empty(Ui.Messages);
         }
     }
 }

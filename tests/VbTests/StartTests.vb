@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Each VB program starts from its own entry point and opens its window; with no settings in the
-''' registry its Load shows its own error box (026 then just shows its defaults).
+''' registry its Load shows its own error box (026 then just shows its defaults); once 026 has
+''' registered the connection, none shows an error.
 ''' </summary>
 Public Class StartTests
 
@@ -38,6 +39,24 @@ Public Class StartTests
         Ui.Program(mainForm, Sub(f) shown = f.Text)
         Assert.Equal(title, shown)
         Assert.StartsWith("次のエラーが発生したため", Assert.Single(Ui.Messages))
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Programs), DisableDiscoveryEnumeration:=True)>
+    Public Sub WindowOpensWithoutErrorOnceRegistered(mainForm As Type, title As String)
+        Db.Register()
+        If mainForm Is GetType(高校マスタメンテナンス.Form1) Then
+            ' 013 lists the schools of a prefecture: the user registers one in 020 first.
+            Ui.Program(GetType(都道府県マスタメンテナンス.Form1), Sub(f)
+                                                                  Ui.Get(Of TextBox)(f, "TextBox1").Text = "13"
+                                                                  Ui.Get(Of TextBox)(f, "TextBox2").Text = "東京都"
+                                                                  Ui.Click(f, "Button1")
+                                                              End Sub)
+        End If
+        Dim shown As String = Nothing
+        Ui.Program(mainForm, Sub(f) shown = f.Text)
+        Assert.Equal(title, shown)
+        Assert.Empty(Ui.Messages)
     End Sub
 
     <Fact>

@@ -77,6 +77,12 @@ sealed class Server
         }
     }
 
+    public List<string> Databases() => Directory.GetFiles(Data, "*.db").Select(Path.GetFileNameWithoutExtension).Order().ToList();
+
+    /// <summary>A database's id: 1 for master, 5 on for the others in the order of their names.</summary>
+    public int DbId(string database) => database.Equals("master", StringComparison.OrdinalIgnoreCase) ? 1
+        : 5 + Databases().Where(d => d != "master").ToList().FindIndex(d => d.Equals(database, StringComparison.OrdinalIgnoreCase));
+
     public int Join(Session session)
     {
         lock (Gate)
@@ -93,11 +99,12 @@ sealed class Server
 }
 
 /// <summary>One client connection: its login, then its batches and RPCs until it goes.</summary>
-sealed class Session(Server server, TcpClient client)
+sealed partial class Session(Server server, TcpClient client)
 {
     public int Spid;
     public string Database;
     SqliteConnection db;
+    readonly TcpClient client = client;
     readonly Tds tds = new(client.GetStream());
 
     public void Run()
@@ -215,6 +222,7 @@ sealed class Session(Server server, TcpClient client)
             {
                 foreach (var statement in TSql.Statements(sql))
                 {
+                    if (Admin(statement, parameters, done)) continue;
                     using var command = db.CreateCommand();
                     command.CommandText = statement;
                     foreach (var (name, value) in parameters)
@@ -229,6 +237,11 @@ sealed class Session(Server server, TcpClient client)
                     } while (reader.NextResult());
                 }
                 return true;
+            }
+            catch (ServerError e)
+            {
+                tds.Error(e.Number, 16, e.Message);
+                if (e.Then != null) tds.Error(3013, 16, e.Then);
             }
             catch (SqliteException e)
             {

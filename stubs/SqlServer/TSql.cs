@@ -4,8 +4,8 @@ namespace SqlServer;
 
 /// <summary>
 /// Rewrites the T-SQL forms that the programs send and SQLite refuses, and nothing more:
-/// U+3000 spaces, N'...' literals, + joining strings, COLLATE of a SQL Server collation, and
-/// ORDER BY names that SQL Server binds to the select list. Splits a batch into statements.
+/// U+3000 spaces, N'...' literals, + joining strings, COLLATE of a SQL Server collation,
+/// database..table names, and ORDER BY names that SQL Server binds to the select list. Splits a batch into statements.
 /// </summary>
 static class TSql
 {
@@ -33,6 +33,8 @@ static class TSql
         if (words.Count == 0) return;
         for (var i = 0; i < tokens.Count; i++)
         {
+            if (tokens[i].Kind == Kind.Word && i + 2 < tokens.Count && tokens[i + 1].Text == "." && tokens[i + 2].Text == ".")
+                tokens.RemoveRange(i, 3); // master..sysprocesses: the catalog tables stand in every database
             if (tokens[i].Text == "+" && (Near(tokens, i, -1)?.Kind == Kind.Text || Near(tokens, i, 1)?.Kind == Kind.Text))
                 tokens[i] = new Token(Kind.Punct, "||");
             if (Is(tokens[i], "COLLATE") && Near(tokens, i, 1) is { Kind: Kind.Word } collation)

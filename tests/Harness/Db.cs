@@ -1,4 +1,6 @@
 using System;
+using System.Data;
+using System.Data.SqlClient;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
@@ -70,6 +72,18 @@ namespace Harness
 
         /// <summary>Removes the programs' settings from the registry.</summary>
         public static void Forget() => Registry.CurrentUser.DeleteSubKeyTree(Key, false);
+
+        /// <summary>Runs SQL against the stand-in directly, to read what a program stored.</summary>
+        public static DataTable Query(string sql, string database = Name)
+        {
+            using (var connection = new SqlConnection($"Data Source=127.0.0.1,{Port};User ID={Login};Password={Password};Initial Catalog={database};Pooling=false"))
+            using (var adapter = new SqlDataAdapter(sql, connection))
+            {
+                var table = new DataTable();
+                adapter.Fill(table);
+                return table;
+            }
+        }
 
         public static string Setting(string name) => (string)Registry.CurrentUser.OpenSubKey(Key)?.GetValue(name);
     }

@@ -115,12 +115,13 @@ namespace Harness
             else OnDialog?.Invoke(f);
         }
 
-        /// <summary>Closes each program's shared connection, as the end of its process does.</summary>
+        /// <summary>Closes each program's shared connection and the pooled ones, as the end of its process does.</summary>
         static void EndConnections()
         {
             foreach (var assembly in AppDomain.CurrentDomain.GetAssemblies())
                 foreach (var type in assembly.GetTypes().Where(t => t.Name == "Module1"))
                     (type.GetField("Cn", BindingFlags.Public | BindingFlags.Static)?.GetValue(null) as IDisposable)?.Dispose();
+            System.Data.SqlClient.SqlConnection.ClearAllPools();
         }
 
         /// <summary>The control of that name anywhere on the form.</summary>

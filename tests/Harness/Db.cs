@@ -70,6 +70,13 @@ namespace Harness
             });
         }
 
+        /// <summary>Runs a program once the connection is registered, as a user does after 026.</summary>
+        public static void Run(Type mainForm, Action<Form> drive)
+        {
+            Register();
+            Ui.Program(mainForm, drive);
+        }
+
         /// <summary>Removes the programs' settings from the registry.</summary>
         public static void Forget() => Registry.CurrentUser.DeleteSubKeyTree(Key, false);
 
@@ -84,6 +91,10 @@ namespace Harness
                 return table;
             }
         }
+
+        /// <summary>The rows a query returns, each as its values joined by |.</summary>
+        public static string[] Rows(string sql) =>
+            Query(sql).Rows.Cast<DataRow>().Select(r => string.Join("|", r.ItemArray.Select(v => Convert.ToString(v)))).ToArray();
 
         public static string Setting(string name) => (string)Registry.CurrentUser.OpenSubKey(Key)?.GetValue(name);
     }

@@ -129,6 +129,34 @@ namespace Harness
 
         public static void Click(Form form, string name) => Get<Button>(form, name).PerformClick();
 
+        /// <summary>Types text into the control, replacing what it held.</summary>
+        public static void Type(Form form, string name, string text) => Get<Control>(form, name).Text = text;
+
+        /// <summary>Picks the item shown as text in a combo box or list box, or the row of a list view with that first column.</summary>
+        public static void Choose(Form form, string name, string text)
+        {
+            if (Get<Control>(form, name) is ListView view)
+            {
+                foreach (ListViewItem item in view.Items) item.Selected = item.Text == text;
+                return;
+            }
+            var list = Get<ListControl>(form, name);
+            System.Collections.IList items = list is ComboBox c ? c.Items : ((ListBox)list).Items;
+            var index = items.Cast<object>().Select(list.GetItemText).ToList().IndexOf(text);
+            if (index < 0) throw new ArgumentException($"{name} has no item {text}");
+            list.SelectedIndex = index;
+        }
+
+        /// <summary>The items of a list box or combo box as shown, or the rows of a list view with their columns joined by |.</summary>
+        public static string[] Items(Form form, string name)
+        {
+            var control = Get<Control>(form, name);
+            if (control is ListView view)
+                return view.Items.Cast<ListViewItem>().Select(i => string.Join("|", i.SubItems.Cast<ListViewItem.ListViewSubItem>().Select(s => s.Text))).ToArray();
+            System.Collections.IList items = control is ComboBox c ? c.Items : ((ListBox)control).Items;
+            return items.Cast<object>().Select(((ListControl)control).GetItemText).ToArray();
+        }
+
         /// <summary>
         /// Runs print, waits for the PDF that the cups-pdf printer writes for it, and returns its
         /// text as pdftotext reads it (pages separated by form feeds).

@@ -48,8 +48,8 @@ Public Class StartTests
         If mainForm Is GetType(高校マスタメンテナンス.Form1) Then
             ' 013 lists the schools of a prefecture: the user registers one in 020 first.
             Ui.Program(GetType(都道府県マスタメンテナンス.Form1), Sub(f)
-                                                                  Ui.Get(Of TextBox)(f, "TextBox1").Text = "13"
-                                                                  Ui.Get(Of TextBox)(f, "TextBox2").Text = "東京都"
+                                                                  Ui.Type(f, "TextBox1", "13")
+                                                                  Ui.Type(f, "TextBox2", "東京都")
                                                                   Ui.Click(f, "Button1")
                                                               End Sub)
         End If

@@ -825,7 +825,6 @@ Public Class Form1
             TextBox14.Text = ""
             MaskedTextBox2.Text = ""
             ComboBox4.SelectedIndex = -1
-            ComboBox8.SelectedIndex = -1
             Button4.Enabled = False
             Button5.Enabled = False
             Button7.Enabled = False

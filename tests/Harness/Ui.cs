@@ -98,8 +98,9 @@ namespace Harness
             if (type.Name == "MessageBoxForm")
             {
                 Messages.Add((string)type.GetField("msgbox_text", Private).GetValue(f));
-                var buttons = (Button[])type.GetField("buttons", Private).GetValue(f);
-                (buttons.FirstOrDefault(b => b != null && b.DialogResult == Answer) ?? buttons[0]).PerformClick();
+                if (type.GetField("msgbox_buttons", Private).GetValue(f).ToString().Contains(Answer.ToString()))
+                    f.DialogResult = Answer;
+                else ((Button[])type.GetField("buttons", Private).GetValue(f))[0].PerformClick();
             }
             else if (f.GetType().GetField("owner", Private)?.GetValue(f) is FileDialog dialog)
             {
@@ -132,12 +133,17 @@ namespace Harness
         /// <summary>Types text into the control, replacing what it held.</summary>
         public static void Type(Form form, string name, string text) => Get<Control>(form, name).Text = text;
 
-        /// <summary>Picks the item shown as text in a combo box or list box, or the row of a list view with that first column.</summary>
+        /// <summary>Picks the item shown as text in a combo box or list box, the row of a list view with that first column, or the tab of that title.</summary>
         public static void Choose(Form form, string name, string text)
         {
             if (Get<Control>(form, name) is ListView view)
             {
                 foreach (ListViewItem item in view.Items) item.Selected = item.Text == text;
+                return;
+            }
+            if (Get<Control>(form, name) is TabControl tabs)
+            {
+                tabs.SelectedTab = tabs.TabPages.Cast<TabPage>().Single(p => p.Text == text);
                 return;
             }
             var list = Get<ListControl>(form, name);

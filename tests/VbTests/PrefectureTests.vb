@@ -10,9 +10,9 @@ Public Class PrefectureTests
     <Fact>
     Public Sub RegistersUpdatesAndListsPrefectures()
         Run(Sub(f)
-                Enter(f, "81", "登録県")
-                Enter(f, "82", "試験県")
-                Enter(f, "81", "更新県")
+                Setup.Enter(f, "81", "登録県")
+                Setup.Enter(f, "82", "試験県")
+                Setup.Enter(f, "81", "更新県")
             End Sub)
         Assert.Empty(Ui.Messages)
         Assert.Equal({"81|更新県", "82|試験県"}, Db.Rows("SELECT * FROM m_todoufuken WHERE todoufukenid IN ('81','82') ORDER BY 1"))
@@ -25,8 +25,8 @@ Public Class PrefectureTests
     <Fact>
     Public Sub RefusesAnIdNotOfTwoCharactersAndAnEmptyName()
         Run(Sub(f)
-                Enter(f, "8", "短い県")
-                Enter(f, "83", "")
+                Setup.Enter(f, "8", "短い県")
+                Setup.Enter(f, "83", "")
             End Sub)
         Assert.Equal({"都道府県IDは、２字入力してください。", "都道府県名に文字入力してください。"}, Ui.Messages)
         Assert.Empty(Db.Rows("SELECT * FROM m_todoufuken WHERE todoufukenid IN ('8','83')"))
@@ -36,7 +36,7 @@ Public Class PrefectureTests
     Public Sub DeletesTheSelectedPrefecture()
         Dim listed As String() = Nothing
         Run(Sub(f)
-                Enter(f, "84", "削除県")
+                Setup.Enter(f, "84", "削除県")
                 Ui.Choose(f, "ListBox1", "84  削除県")
                 Ui.Click(f, "Button2")
                 listed = Ui.Items(f, "ListBox1")
@@ -47,7 +47,7 @@ Public Class PrefectureTests
 
     <Fact>
     Public Sub ImportsACsvUpdatingAndAddingAndSkippingIdsNotOfTwoCharacters()
-        Run(Sub(f) Enter(f, "85", "旧名県"))
+        Run(Sub(f) Setup.Enter(f, "85", "旧名県"))
         Dim file = Path.GetTempFileName()
         IO.File.WriteAllText(file, "85,新名県" & vbCrLf & "86,追加県" & vbCrLf & "870,長い県" & vbCrLf)
         Ui.Files.Enqueue(file)

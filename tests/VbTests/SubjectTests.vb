@@ -11,9 +11,9 @@ Public Class SubjectTests
     Public Sub RegistersUpdatesAndListsSubjectsUppercasingTheId()
         Dim listed As String() = Nothing
         Run(Sub(f)
-                Enter(f, "sa001", "数学")
-                Enter(f, "SA002", "英語")
-                Enter(f, "SA001", "数学Ⅰ")
+                Setup.Enter(f, "sa001", "数学")
+                Setup.Enter(f, "SA002", "英語")
+                Setup.Enter(f, "SA001", "数学Ⅰ")
                 listed = Ui.Items(f, "ListBox1")
             End Sub)
         Assert.Empty(Ui.Messages)
@@ -26,8 +26,8 @@ Public Class SubjectTests
     Public Sub ListsOnlyTheSubjectsInTheIdRange()
         Dim listed As String() = Nothing
         Run(Sub(f)
-                Enter(f, "SB001", "範囲内")
-                Enter(f, "SC001", "範囲外")
+                Setup.Enter(f, "SB001", "範囲内")
+                Setup.Enter(f, "SC001", "範囲外")
                 Ui.Type(f, "TextBox3", "SB001")
                 Ui.Type(f, "TextBox4", "SB999")
                 Ui.Click(f, "Button3")
@@ -39,8 +39,8 @@ Public Class SubjectTests
     <Fact>
     Public Sub RefusesAnIdNotOfFiveCharactersAndAnEmptyName()
         Run(Sub(f)
-                Enter(f, "SD01", "短い")
-                Enter(f, "SD001", "")
+                Setup.Enter(f, "SD01", "短い")
+                Setup.Enter(f, "SD001", "")
             End Sub)
         Assert.Equal({"科目IDは、５字入力してください。", "科目名に文字入力してください。"}, Ui.Messages)
         Assert.Empty(Db.Rows("SELECT * FROM m_kamoku WHERE kamokuid LIKE 'SD%'"))
@@ -49,7 +49,7 @@ Public Class SubjectTests
     <Fact>
     Public Sub DeletesTheSelectedSubject()
         Run(Sub(f)
-                Enter(f, "SE001", "消える科目")
+                Setup.Enter(f, "SE001", "消える科目")
                 Ui.Choose(f, "ListBox1", "SE001  消える科目")
                 Ui.Click(f, "Button2")
             End Sub)
@@ -58,7 +58,7 @@ Public Class SubjectTests
 
     <Fact>
     Public Sub ImportsACsvUpdatingAndAddingAndSkippingIdsNotOfFiveCharacters()
-        Run(Sub(f) Enter(f, "SF001", "旧科目"))
+        Run(Sub(f) Setup.Enter(f, "SF001", "旧科目"))
         Dim file = Path.GetTempFileName()
         IO.File.WriteAllText(file, "sf001,新科目" & vbCrLf & "sf002,追加科目,備考" & vbCrLf & "SF03,短い科目" & vbCrLf)
         Ui.Files.Enqueue(file)

@@ -22,6 +22,14 @@ namespace Harness
         /// <summary>A department through 025.</summary>
         public static void Department(string id, string name) => Register(typeof(学科マスタメンテナンス.Form1), id, name);
 
+        /// <summary>A high school of a prefecture through 013.</summary>
+        public static void School(string id, string prefecture, string name) =>
+            Db.Run(typeof(高校マスタメンテナンス.Form1), f =>
+            {
+                Ui.Choose(f, "ComboBox1", prefecture);
+                Enter(f, id, name);
+            });
+
         /// <summary>A subject through 010.</summary>
         public static void Subject(string id, string name) => Register(typeof(科目マスタメンテナンス.Form1), id, name);
 
@@ -30,7 +38,7 @@ namespace Harness
         /// 在籍・復学, and clicks 登録. birth is typed as 027's mask shows it: yyyy年MM月dd日.
         /// </summary>
         public static void EnterStudent(Form f, string id, string number, string year, string name, string kana, string birth,
-                                        string department, string grade, string klass, string gender, bool graduated = false)
+                                        string department, string grade, string klass, string gender, bool graduated = false, string school = "")
         {
             Ui.Choose(f, "ComboBox1", department);
             Ui.Click(f, "Button6");
@@ -46,6 +54,7 @@ namespace Harness
             Ui.Choose(f, "ComboBox8", gender);
             Ui.Choose(f, "ComboBox9", "在籍・復学");
             Ui.Get<CheckBox>(f, "CheckBox1").Checked = graduated;
+            Ui.Type(f, "TextBox15", school);
             Ui.Click(f, "Button1");
         }
 

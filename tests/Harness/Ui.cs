@@ -56,6 +56,7 @@ namespace Harness
                 timer.Tick += (s, e) =>
                 {
                     var open = Application.OpenForms.Cast<Form>().Where(f => f.Visible).ToArray();
+                    handled.RemoveWhere(f => !open.Contains(f)); // a dialog shown again is answered again
                     foreach (Form f in open)
                     {
                         // The main window is driven once its Load has ended, i.e. no box of its own is open.

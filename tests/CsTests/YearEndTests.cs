@@ -23,8 +23,7 @@ namespace CsTests
         static void Click(string button, DialogResult answer)
         {
             Ui.Answer = answer;
-            try { Db.Run(typeof(年次処理.Form1), f => Ui.Click(f, button)); }
-            finally { Ui.Answer = DialogResult.Yes; }
+            Db.Run(typeof(年次処理.Form1), f => Ui.Click(f, button));
         }
 
         [Fact]

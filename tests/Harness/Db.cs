@@ -73,7 +73,9 @@ namespace Harness
         /// <summary>Runs a program once the connection is registered, as a user does after 026.</summary>
         public static void Run(Type mainForm, Action<Form> drive)
         {
+            var answer = Ui.Answer;
             Register();
+            Ui.Answer = answer;
             Ui.Program(mainForm, drive);
         }
 

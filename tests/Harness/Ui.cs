@@ -22,7 +22,7 @@ namespace Harness
 
         /// <summary>Every message box shown since the program started: its text.</summary>
         public static readonly List<string> Messages = new List<string>();
-        /// <summary>The button pressed on a message box that has it; else the first button.</summary>
+        /// <summary>The button pressed on a message box that has it, else the first button; Yes again once the program ends.</summary>
         public static DialogResult Answer = DialogResult.Yes;
         /// <summary>The paths given to file dialogs, one a dialog; with none left, Cancel.</summary>
         public static readonly Queue<string> Files = new Queue<string>();
@@ -86,6 +86,7 @@ namespace Harness
                 Application.ThreadException -= unhandled;
                 foreach (Form f in Application.OpenForms.Cast<Form>().ToArray()) f.Dispose();
                 EndConnections();
+                Answer = DialogResult.Yes;
                 done.Set();
             });
             if (!done.Wait(TimeSpan.FromSeconds(seconds)))
@@ -130,6 +131,14 @@ namespace Harness
         public static T Get<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
         public static void Click(Form form, string name) => Get<Button>(form, name).PerformClick();
+
+        /// <summary>Clicks the control with the left mouse button (its MouseClick event).</summary>
+        public static void MouseClick(Form form, string name) =>
+            typeof(Control).GetMethod("OnMouseClick", Private).Invoke(Get<Control>(form, name), new object[] { new MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0) });
+
+        /// <summary>Presses a key on the control (its KeyPress event), e.g. '\r' for Enter.</summary>
+        public static void Press(Form form, string name, char key) =>
+            typeof(Control).GetMethod("OnKeyPress", Private).Invoke(Get<Control>(form, name), new object[] { new KeyPressEventArgs(key) });
 
         /// <summary>Types text into the control, replacing what it held.</summary>
         public static void Type(Form form, string name, string text) => Get<Control>(form, name).Text = text;

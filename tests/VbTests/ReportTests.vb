@@ -1,0 +1,120 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+''' <summary>022 成績表印刷: a class's students, their rated scores printed one student a page, the thresholds file.</summary>
+Public Class ReportTests
+
+    Private Shared ReadOnly Thresholds As String = Path.Combine(Environment.CurrentDirectory, "成績表印刷.TXT")
+
+    ''' <summary>Two students of year 2, class 2組, with scores of year 2; a -1 (履修中) is left out of the report.</summary>
+    Private Shared Sub Students()
+        File.Delete(Thresholds)
+        Setup.Department("Q1", "成績表学科")
+        Setup.Subject("QA001", "表国語")
+        Setup.Subject("QA002", "表数学")
+        Setup.Subject("QA003", "表英語")
+        Db.Run(GetType(学生管理.Form1), Sub(f)
+                                          Setup.EnterStudent(f, "T22001", "1", "2025", "表一郎", "ヒョウ", "2007年04月01日", "成績表学科", "2", "2組", "男")
+                                          Setup.EnterStudent(f, "T22002", "2", "2025", "表二子", "ヒョウ", "2007年05月01日", "成績表学科", "2", "2組", "女")
+                                      End Sub)
+        Db.Query("DELETE FROM m_seiseki WHERE gakuid LIKE 'T22%'")
+        Db.Query("INSERT INTO m_seiseki VALUES ('T22001', 'QA001', '必', 2, 85), ('T22001', 'QA002', '必', 2, 72), ('T22001', 'QA003', '選', 2, -1), " &
+                 "('T22002', 'QA001', '必', 2, 60), ('T22002', 'QA002', '必', 2, 30)")
+    End Sub
+
+    Private Shared Sub ChooseClass(f As Form)
+        Ui.Choose(f, "ComboBox3", "成績表学科")
+        Ui.Choose(f, "ComboBox4", "2")
+        Ui.Choose(f, "ComboBox5", "2組")
+    End Sub
+
+    ''' <summary>
+    ''' The printed text, white space folded, pages split at form feeds. (Digits that the page also
+    ''' prints in another size of the same font come out of Mono's printing without a text mapping,
+    ''' so the header's student number is not read back.)
+    ''' </summary>
+    Private Shared Function Pages(text As String) As String()
+        Return text.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", " ").Trim()).Where(Function(p) p <> "").ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ListsTheStudentsOfAClass()
+        Students()
+        Dim listed As String() = Nothing
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           ChooseClass(f)
+                                           listed = Ui.Items(f, "ListView2")
+                                       End Sub)
+        Assert.Equal({"1|T22001|表一郎", "2|T22002|表二子"}, listed)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsOneStudentsScoresRatedByTheThresholds()
+        Students()
+        Dim printed As String = Nothing
+        Ui.Answer = DialogResult.No
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           ChooseClass(f)
+                                           Ui.Choose(f, "ListView2", "1")
+                                           printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
+                                       End Sub)
+        Assert.Equal({"印刷プレビューを表示しますか？"}, Ui.Messages)
+        Dim page = Assert.Single(Pages(printed))
+        Assert.Contains("成 績 表", page)
+        Assert.Contains("成績表学科", page)
+        Assert.Contains("学生氏名：表一郎", page)
+        Assert.Contains("表国語 85 優 2", page)
+        Assert.Contains("表数学 72 良 2", page)
+        Assert.DoesNotContain("表英語", page)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheWholeClassOneStudentAPage()
+        Students()
+        Dim printed As String = Nothing
+        Ui.Answer = DialogResult.No
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           ChooseClass(f)
+                                           Ui.Get(Of CheckBox)(f, "CheckBox1").Checked = True
+                                           printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
+                                       End Sub)
+        Dim both = Pages(printed)
+        Assert.Equal(2, both.Length)
+        Assert.Contains("学生氏名：表一郎", both(0))
+        Assert.Contains("学生氏名：表二子", both(1))
+        Assert.Contains("表国語 60 可 2", both(1))
+        Assert.Contains("表数学 30 不 2", both(1))
+    End Sub
+
+    <Fact>
+    Public Sub RefusesAReportWithNoScoresOfTheYearAndPreviewsOnYes()
+        Students()
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           ChooseClass(f)
+                                           Ui.Choose(f, "ComboBox1", "1")
+                                           Ui.Choose(f, "ListView2", "2")
+                                           Ui.Click(f, "Button1")
+                                           Ui.Choose(f, "ComboBox1", "")
+                                           Ui.Choose(f, "ListView2", "1")
+                                           Ui.Choose(f, "ListView2", "2")
+                                           Ui.Click(f, "Button1")
+                                       End Sub)
+        Assert.Equal({"何も登録されていないので印刷できません。", "印刷プレビューを表示しますか？"}, Ui.Messages)
+        Assert.Single(Ui.Previews)
+    End Sub
+
+    <Fact>
+    Public Sub ReadsTheThresholdsFileAtStartAndWritesItAtClose()
+        File.WriteAllText(Thresholds, "90,秀,75,優,60,良,40,可,0,不")
+        Dim shown As String() = Nothing
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           shown = Enumerable.Range(1, 10).Select(Function(i) Ui.Get(Of TextBox)(f, "TextBox" & i).Text).ToArray()
+                                           Ui.Type(f, "TextBox1", "95")
+                                       End Sub)
+        Dim written = File.ReadAllText(Thresholds).Trim()
+        File.Delete(Thresholds)
+        Assert.Equal({"90", "秀", "優", "75", "良", "60", "可", "40", "不", "0"}, shown)
+        Assert.Equal("95,秀,75,優,60,良,40,可,0,不", written)
+    End Sub
+
+End Class

@@ -1,7 +1,8 @@
 #!/bin/bash
 # Prepares this Linux host (as root, idempotent) to build and run the programs: Debian packages,
 # the ja_JP.UTF-8 locale, the MS font alias (fonts.conf), CUPS with the cups-pdf printer as
-# default printer, and Xvfb on :99 when DISPLAY is unset or :99 is not running.
+# default printer, the stand-in for libgdiplus' printed text (stubs/gdiplus-print) with the Mono
+# config that maps to it, and Xvfb on :99 when DISPLAY is unset or :99 is not running.
 set -e
 cd "$(dirname "$0")"
 PKGS="mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
@@ -24,6 +25,13 @@ fi
 if ! lpstat -p PDF >/dev/null 2>&1; then
   lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o media=A4 2>/dev/null
   lpadmin -d PDF
+fi
+print=stubs/gdiplus-print
+if [ ! -e $print/bin/mono-config ] || [ $print/gdiplus-print.c -nt $print/bin/mono-config ]; then
+  mkdir -p $print/bin
+  gcc -shared -fPIC -O2 -o $print/bin/libgdiplus-print.so $print/gdiplus-print.c \
+    -Wl,--no-as-needed -l:libgdiplus.so.0 -l:libcairo.so.2 -ldl
+  sed "/dll=\"gdiplus\(.dll\)\?\"/s|target=\"[^\"]*\"|target=\"$PWD/$print/bin/libgdiplus-print.so\"|" /etc/mono/config > $print/bin/mono-config
 fi
 if [ "${DISPLAY:-:99}" = ":99" ] && [ ! -e /tmp/.X11-unix/X99 ]; then
   setsid Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 < /dev/null &

@@ -4,7 +4,7 @@
 # login $SQLSERVER_LOGIN (sa) with $SQLSERVER_PASSWORD (gakusei), data in $SQLSERVER_DATA, DB1 from db/schema.sql.
 set -e
 cd "$(dirname "$0")"
-export LANG=ja_JP.UTF-8 DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all
+export LANG=ja_JP.UTF-8 DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all MONO_CONFIG=$PWD/stubs/gdiplus-print/bin/mono-config
 ./setup.sh
 if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
   data=${SQLSERVER_DATA:-$HOME/.local/share/学生管理システム}

@@ -3,7 +3,7 @@
 # The programs' registry (HKCU) starts empty in a fresh HOME, which is also the programs' working folder.
 set -e
 cd "$(dirname "$0")"
-export LANG=ja_JP.UTF-8 DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all
+export LANG=ja_JP.UTF-8 DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all MONO_CONFIG=$PWD/stubs/gdiplus-print/bin/mono-config
 ./setup.sh
 dotnet build -nologo -v q 学生管理システム.slnx
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')

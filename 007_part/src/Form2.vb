@@ -3,7 +3,7 @@ Imports System.Globalization
 
 ''' <summary>
 ''' Student search dialog. The chosen student comes back through Form1.ReturnDialog and
-''' Form1.Rgakuid, and the form is hidden rather than closed.
+''' Form1.Rgakuid; closing the dialog only hides it, so the instance is kept.
 ''' </summary>
 Public Class Form2
 
@@ -38,7 +38,7 @@ Public Class Form2
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Form1.ReturnDialog = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -46,7 +46,7 @@ Public Class Form2
         ' OK is enabled only while a row is selected, so SelectedItems(0) exists. SubItems(0) is
         ' the item text, the student number.
         Form1.Rgakuid = ListView1.SelectedItems(0).SubItems(0).Text       '学生番号取得
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Public Class Form2
 
     ''' <summary>
-    ''' Load runs once per instance. The buttons only hide the form, so showing it again keeps the
+    ''' Load runs once per instance. The buttons close the dialog, which only hides it, so showing it again keeps the
     ''' earlier criteria and rows.
     ''' </summary>
     Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -44,7 +44,7 @@ Public Class Form2
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'キャンセルにしておく
         Form1.ReturnDialog = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -55,7 +55,7 @@ Public Class Form2
         ' and its first column is gakuid.
         Form1.Rgakuid = ListView1.SelectedItems(0).SubItems(0).Text
 
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -113,10 +113,13 @@ Public Class Form2
             ListView1.Items.Add(sr("gakuid").ToString(), i)     '学生番号
             ListView1.Items(i).SubItems.Add(sr("name").ToString()) '氏名
             ListView1.Items(i).SubItems.Add(sr("furigana").ToString()) 'カナ氏名
-            ' A DBNull value gives "", which skips the parse.
+            ' A DBNull value gives "", which leaves the cell blank.
             If sr("seinen").ToString <> "" Then '生年月日
                 dt = DateTime.Parse(sr("seinen").ToString)
                 ListView1.Items(i).SubItems.Add(dt.ToString("gy年MM月dd日", DoutDT))
+            Else
+                ' Add a blank cell so the later columns stay aligned.
+                ListView1.Items(i).SubItems.Add("")
             End If
             ListView1.Items(i).SubItems.Add(sr("nendo").ToString()) '入学年度
 

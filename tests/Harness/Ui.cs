@@ -69,7 +69,11 @@ namespace Harness
                                 f.Close();
                             }));
                         else
-                            f.BeginInvoke((Action)(() => Answer_(f)));
+                            f.BeginInvoke((Action)(() =>
+                            {
+                                try { Answer_(f); }
+                                catch (Exception ex) { failure = failure ?? ex; f.Close(); }
+                            }));
                     }
                 };
                 ThreadExceptionEventHandler unhandled = (s, e) => failure = failure ?? e.Exception;

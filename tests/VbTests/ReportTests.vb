@@ -29,12 +29,12 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' The printed text, white space folded, pages split at form feeds. (Digits that the page also
+    ''' The printed text without white space, pages split at form feeds. (Digits that the page also
     ''' prints in another size of the same font come out of Mono's printing without a text mapping,
     ''' so the header's student number is not read back.)
     ''' </summary>
     Private Shared Function Pages(text As String) As String()
-        Return text.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", " ").Trim()).Where(Function(p) p <> "").ToArray()
+        Return text.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", "")).Where(Function(p) p <> "").ToArray()
     End Function
 
     <Fact>
@@ -60,11 +60,11 @@ Public Class ReportTests
                                        End Sub)
         Assert.Equal({"印刷プレビューを表示しますか？"}, Ui.Messages)
         Dim page = Assert.Single(Pages(printed))
-        Assert.Contains("成 績 表", page)
+        Assert.Contains("成績表", page)
         Assert.Contains("成績表学科", page)
         Assert.Contains("学生氏名：表一郎", page)
-        Assert.Contains("表国語 85 優 2", page)
-        Assert.Contains("表数学 72 良 2", page)
+        Assert.Contains("表国語85優2", page)
+        Assert.Contains("表数学72良2", page)
         Assert.DoesNotContain("表英語", page)
     End Sub
 
@@ -82,8 +82,8 @@ Public Class ReportTests
         Assert.Equal(2, both.Length)
         Assert.Contains("学生氏名：表一郎", both(0))
         Assert.Contains("学生氏名：表二子", both(1))
-        Assert.Contains("表国語 60 可 2", both(1))
-        Assert.Contains("表数学 30 不 2", both(1))
+        Assert.Contains("表国語60可2", both(1))
+        Assert.Contains("表数学30不2", both(1))
     End Sub
 
     <Fact>

@@ -177,14 +177,17 @@ namespace Harness
             return items.Cast<object>().Select(((ListControl)control).GetItemText).ToArray();
         }
 
+        /// <summary>Where the cups-pdf printer writes: PDF in the user's home (from the passwd file).</summary>
+        public static string PdfFolder =>
+            Path.Combine(File.ReadLines("/etc/passwd").First(l => l.StartsWith(Environment.UserName + ":")).Split(':')[5], "PDF");
+
         /// <summary>
         /// Runs print, waits for the PDF that the cups-pdf printer writes for it, and returns its
         /// text as pdftotext reads it (pages separated by form feeds).
         /// </summary>
         public static string Printed(Action print, int seconds = 60)
         {
-            var home = File.ReadLines("/etc/passwd").First(l => l.StartsWith(Environment.UserName + ":")).Split(':')[5];
-            var dir = Directory.CreateDirectory(Path.Combine(home, "PDF")).FullName;
+            var dir = Directory.CreateDirectory(PdfFolder).FullName;
             var before = new HashSet<string>(Directory.GetFiles(dir, "*.pdf"));
             print();
             var stop = DateTime.Now.AddSeconds(seconds);

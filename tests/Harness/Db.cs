@@ -24,7 +24,7 @@ namespace Harness
 
         static Db()
         {
-            Root = AppDomain.CurrentDomain.BaseDirectory;
+            Root = Path.GetDirectoryName(typeof(Db).Assembly.Location);
             while (!File.Exists(Path.Combine(Root, "学生管理システム.slnx"))) Root = Path.GetDirectoryName(Root.TrimEnd('/'));
             Data = Path.Combine(Path.GetTempPath(), "sqlserver-" + Guid.NewGuid().ToString("N"));
             var probe = new TcpListener(IPAddress.Loopback, 0);

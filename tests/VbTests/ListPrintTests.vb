@@ -1,0 +1,122 @@
+Imports System.Text.RegularExpressions
+
+''' <summary>002 学生住所一覧印刷, 023 学生一覧印刷, 015 学生住所ラベル印刷: list a class, print across pages, preview.</summary>
+Public Class ListPrintTests
+
+    ''' <summary>
+    ''' 95 students of year 1, class 1組 (一覧01-一覧95) and 12 of class 2組 (札01-札12, 女 for odd numbers),
+    ''' each with a 学生住所 (宛先 = name).
+    ''' </summary>
+    Private Shared Sub Students()
+        Setup.Department("W1", "一覧学科")
+        Db.Query("DELETE FROM m_gakusei WHERE gakkaid = 'W1'")
+        Db.Query("DELETE FROM m_add WHERE gakuid LIKE 'T3%'")
+        Dim rows = Enumerable.Range(1, 95).Select(Function(n) ($"T30{n:000}", n, $"一覧{n:00}", "01")).
+            Concat(Enumerable.Range(1, 12).Select(Function(n) ($"T31{n:000}", n, $"札{n:00}", "02"))).ToArray()
+        Db.Query("INSERT INTO m_gakusei (gakuid, nendo, gakkaid, courseid, gakunen, classid, syu_no, name, furigana, seibetsu) VALUES " &
+                 String.Join(", ", rows.Select(Function(r) $"('{r.Item1}', 2026, 'W1', '00', 1, '{r.Item4}', {r.Item2}, '{r.Item3}', 'ｲﾁﾗﾝ', '{If(r.Item2 Mod 2 = 1, "女", "男")}')")))
+        Db.Query("INSERT INTO m_add (gakuid, add_id, atesaki, zip, add1, add2, add3, tel1) VALUES " &
+                 String.Join(", ", rows.Select(Function(r) $"('{r.Item1}', 0, '{r.Item3}', '100-{r.Item2:0000}', '東京都', '千代田区', '{r.Item2}番', '03-0000-{r.Item2:0000}')")))
+    End Sub
+
+    Private Shared Function Pages(printed As String) As String()
+        Return printed.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", "")).Where(Function(p) p <> "").ToArray()
+    End Function
+
+    ''' <summary>Asserts that the pages hold the names prefix01.., perPage a page, in order.</summary>
+    Private Shared Sub AssertPaged(pages As String(), prefix As String, count As Integer, perPage As Integer)
+        Assert.Equal((count + perPage - 1) \ perPage, pages.Length)
+        For n = 1 To count
+            Assert.Contains($"{prefix}{n:00}", pages((n - 1) \ perPage))
+        Next
+    End Sub
+
+    Private Shared Sub ChooseClass(f As Form)
+        Ui.Choose(f, "ComboBox3", "一覧学科")
+        Ui.Choose(f, "ComboBox4", "1")
+        Ui.Choose(f, "ComboBox5", "1組")
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheAddressList34StudentsAPage()
+        Students()
+        Dim printed As String = Nothing
+        Ui.Answer = DialogResult.No
+        Db.Run(GetType(学生住所一覧印刷.Form1), Sub(f)
+                                                ChooseClass(f)
+                                                Ui.Choose(f, "ComboBox1", "学生住所")
+                                                printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
+                                            End Sub)
+        Dim all = Pages(printed)
+        AssertPaged(all, "一覧", 95, 34)
+        Assert.Contains("学生住所一覧（学生住所）", all(0))
+        Assert.Contains("100-0034", all(0))
+        Assert.Contains("東京都千代田区34番", all(0))
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheClassList90StudentsAPage()
+        Students()
+        Dim printed As String = Nothing
+        Ui.Answer = DialogResult.No
+        Db.Run(GetType(学生一覧印刷.Form1), Sub(f)
+                                             ChooseClass(f)
+                                             printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
+                                         End Sub)
+        Dim all = Pages(printed)
+        AssertPaged(all, "一覧", 95, 90)
+        Assert.Contains("90T30090一覧90", all(0))
+    End Sub
+
+    <Fact>
+    Public Sub PreviewsBothListsOnYes()
+        Students()
+        Db.Run(GetType(学生住所一覧印刷.Form1), Sub(f)
+                                                ChooseClass(f)
+                                                Ui.Choose(f, "ComboBox1", "保護者住所")
+                                                Ui.Click(f, "Button1")
+                                            End Sub)
+        Db.Run(GetType(学生一覧印刷.Form1), Sub(f)
+                                             ChooseClass(f)
+                                             Ui.Click(f, "Button1")
+                                         End Sub)
+        Assert.Single(Ui.Previews)
+    End Sub
+
+    Private Shared Sub SearchLabels(f As Form, gender As String)
+        Ui.Choose(f, "ComboBox4", "学生住所")
+        Ui.Choose(f, "ComboBox1", "一覧学科")
+        Ui.Choose(f, "ComboBox2", "1")
+        Ui.Choose(f, "ComboBox3", "2組")
+        If gender IsNot Nothing Then Ui.Choose(f, "ComboBox8", gender)
+        Ui.Click(f, "Button3")
+    End Sub
+
+    <Fact>
+    Public Sub SearchesLabelsByClassAndGender()
+        Students()
+        Dim women As String() = Nothing
+        Db.Run(GetType(学生住所ラベル印刷.Form1), Sub(f)
+                                                  SearchLabels(f, "女")
+                                                  women = Ui.Items(f, "ListView1").Select(Function(r) r.Split("|"c)(7)).ToArray()
+                                              End Sub)
+        Assert.Equal({"札01", "札03", "札05", "札07", "札09", "札11"}, women)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTenLabelsAPage()
+        Students()
+        Dim printed As String = Nothing
+        Ui.Answer = DialogResult.No
+        Db.Run(GetType(学生住所ラベル印刷.Form1), Sub(f)
+                                                  SearchLabels(f, Nothing)
+                                                  printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
+                                              End Sub)
+        Dim all = Pages(printed)
+        AssertPaged(all, "札", 12, 10)
+        Assert.Contains("札10様", all(0))
+        Assert.Contains("100-0010", all(0))
+        Assert.Contains("千代田区", all(1))
+    End Sub
+
+End Class

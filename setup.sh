@@ -5,7 +5,7 @@
 # config that maps to it, and Xvfb on :99 when DISPLAY is unset or :99 is not running.
 set -e
 cd "$(dirname "$0")"
-PKGS="mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
+PKGS="gcc libc6-dev mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
 if ! dpkg -s $PKGS >/dev/null 2>&1; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PKGS >/dev/null

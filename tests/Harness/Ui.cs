@@ -177,6 +177,13 @@ namespace Harness
             return items.Cast<object>().Select(((ListControl)control).GetItemText).ToArray();
         }
 
+        /// <summary>
+        /// The pages of printed text (split at form feeds), each without white space: the PDF's text
+        /// breaks between scripts and columns where the page shows none.
+        /// </summary>
+        public static string[] Pages(string printed) =>
+            printed.Split('\f').Select(p => System.Text.RegularExpressions.Regex.Replace(p, "\\s+", "")).Where(p => p != "").ToArray();
+
         /// <summary>Where the cups-pdf printer writes: PDF in the user's home (from the passwd file).</summary>
         public static string PdfFolder =>
             Path.Combine(File.ReadLines("/etc/passwd").First(l => l.StartsWith(Environment.UserName + ":")).Split(':')[5], "PDF");

@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' 009 在学証明書 (certificate 0), 003 卒業見込証明書 (2), 016 卒業証明書 (1): signer settings, search,
@@ -36,11 +35,6 @@ Public Class CertificateTests
         Ui.Type(f, "TextBox1", id)
         Ui.Click(f, "Button1")
     End Sub
-
-    ''' <summary>The printed text without white space (the PDF's text breaks between scripts).</summary>
-    Private Shared Function Text(printed As String) As String
-        Return Regex.Replace(printed, "\s+", "")
-    End Function
 
     <Theory>
     <MemberData(NameOf(Programs), DisableDiscoveryEnumeration:=True)>
@@ -90,7 +84,7 @@ Public Class CertificateTests
         Assert.Equal({"証明書が発行されました。", "証明書が発行されました。"}, Ui.Messages)
         Assert.Equal({"1|" & today, "2|" & today}, history)
         Assert.Equal({id & "|1|" & student, id & "|2|" & student}, Db.Rows("SELECT syoumeiid, syoumeino, gakuid FROM m_syoumei_ri ORDER BY 2"))
-        Dim page = Text(first)
+        Dim page = String.Concat(Ui.Pages(first))
         Assert.Contains(title, page)
         Assert.Contains("１号", page)
         Assert.Contains(If(student = "T09001", "氏名証明一郎平成19年04月01日生", "氏名証明卒子平成15年05月06日生"), page)
@@ -98,7 +92,7 @@ Public Class CertificateTests
         Assert.Contains(today, page)
         Assert.Contains("発行高等学校", page)
         Assert.Contains("校長署名花子", page)
-        Assert.Contains("２号", Text(second))
+        Assert.Contains("２号", String.Concat(Ui.Pages(second)))
     End Sub
 
     <Theory>
@@ -115,8 +109,8 @@ Public Class CertificateTests
                             Ui.Click(f, "Button4")
                         End Sub)
         Assert.Equal({"証明書が再発行されました。", "履歴を削除しますか？"}, Ui.Messages)
-        Assert.Contains("４２号", Text(reprinted))
-        Assert.Contains("令和8年05月01日", Text(reprinted))
+        Assert.Contains("４２号", String.Concat(Ui.Pages(reprinted)))
+        Assert.Contains("令和8年05月01日", String.Concat(Ui.Pages(reprinted)))
         Assert.Equal({"42"}, Db.Rows("SELECT syoumeino FROM m_syoumei_ri"))
     End Sub
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text.RegularExpressions
 
 ''' <summary>007 成績証明書発行 (certificate 3): settings and thresholds, search, Form2, issue, reprint, delete.</summary>
 Public Class GradeCertificateTests
@@ -61,7 +60,7 @@ Public Class GradeCertificateTests
                                                pdfs -= Directory.GetFiles(folder, "*.pdf").Length
                                                history = Ui.Items(f, "ListView1")
                                            End Sub)
-        Dim page = Regex.Replace(printed, "\s+", "")
+        Dim page = String.Concat(Ui.Pages(printed))
         Assert.Contains("成績証明書", page)
         Assert.Contains("成績証子", page)
         Assert.Contains("証明国語優", page)
@@ -100,7 +99,7 @@ Public Class GradeCertificateTests
         End Try
         Assert.Equal("T07001", picked)
         Assert.Equal({"証明書が再発行されました。", "履歴を削除しますか？"}, Ui.Messages)
-        Assert.Contains("５２号", Regex.Replace(reprinted, "\s+", ""))
+        Assert.Contains("５２号", String.Concat(Ui.Pages(reprinted)))
         Assert.Equal({"52"}, Db.Rows("SELECT syoumeino FROM m_syoumei_ri"))
     End Sub
 

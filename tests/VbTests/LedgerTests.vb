@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>011 証明書発行台帳印刷: the issue log of a date range and certificate type, printed 37 rows a page.</summary>
 Public Class LedgerTests
 
@@ -28,7 +26,7 @@ Public Class LedgerTests
                                                    Query(f, "卒業証明書発行台帳")
                                                    printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                                End Sub)
-        Dim pages = printed.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", "")).Where(Function(p) p <> "").ToArray()
+        Dim pages = Ui.Pages(printed)
         Assert.Equal(2, pages.Length)
         Assert.Contains("卒業証明書発行台帳", pages(0))
         Assert.Contains("101令和8年11月18日T11001台帳卒子卒業", pages(0))

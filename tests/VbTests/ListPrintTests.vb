@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>002 学生住所一覧印刷, 023 学生一覧印刷, 015 学生住所ラベル印刷: list a class, print across pages, preview.</summary>
 Public Class ListPrintTests
 
@@ -18,10 +16,6 @@ Public Class ListPrintTests
         Db.Query("INSERT INTO m_add (gakuid, add_id, atesaki, zip, add1, add2, add3, tel1) VALUES " &
                  String.Join(", ", rows.Select(Function(r) $"('{r.Item1}', 0, '{r.Item3}', '100-{r.Item2:0000}', '東京都', '千代田区', '{r.Item2}番', '03-0000-{r.Item2:0000}')")))
     End Sub
-
-    Private Shared Function Pages(printed As String) As String()
-        Return printed.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", "")).Where(Function(p) p <> "").ToArray()
-    End Function
 
     ''' <summary>Asserts that the pages hold the names prefix01.., perPage a page, in order.</summary>
     Private Shared Sub AssertPaged(pages As String(), prefix As String, count As Integer, perPage As Integer)
@@ -47,7 +41,7 @@ Public Class ListPrintTests
                                                 Ui.Choose(f, "ComboBox1", "学生住所")
                                                 printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                             End Sub)
-        Dim all = Pages(printed)
+        Dim all = Ui.Pages(printed)
         AssertPaged(all, "一覧", 95, 34)
         Assert.Contains("学生住所一覧（学生住所）", all(0))
         Assert.Contains("100-0034", all(0))
@@ -63,7 +57,7 @@ Public Class ListPrintTests
                                              ChooseClass(f)
                                              printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                          End Sub)
-        Dim all = Pages(printed)
+        Dim all = Ui.Pages(printed)
         AssertPaged(all, "一覧", 95, 90)
         Assert.Contains("90T30090一覧90", all(0))
     End Sub
@@ -112,7 +106,7 @@ Public Class ListPrintTests
                                                   SearchLabels(f, Nothing)
                                                   printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                               End Sub)
-        Dim all = Pages(printed)
+        Dim all = Ui.Pages(printed)
         AssertPaged(all, "札", 12, 10)
         Assert.Contains("札10様", all(0))
         Assert.Contains("100-0010", all(0))

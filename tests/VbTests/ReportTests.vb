@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text.RegularExpressions
 
 ''' <summary>022 成績表印刷: a class's students, their rated scores printed one student a page, the thresholds file.</summary>
 Public Class ReportTests
@@ -28,15 +27,6 @@ Public Class ReportTests
         Ui.Choose(f, "ComboBox5", "2組")
     End Sub
 
-    ''' <summary>
-    ''' The printed text without white space, pages split at form feeds. (Digits that the page also
-    ''' prints in another size of the same font come out of Mono's printing without a text mapping,
-    ''' so the header's student number is not read back.)
-    ''' </summary>
-    Private Shared Function Pages(text As String) As String()
-        Return text.Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", "")).Where(Function(p) p <> "").ToArray()
-    End Function
-
     <Fact>
     Public Sub ListsTheStudentsOfAClass()
         Students()
@@ -59,7 +49,7 @@ Public Class ReportTests
                                            printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                        End Sub)
         Assert.Equal({"印刷プレビューを表示しますか？"}, Ui.Messages)
-        Dim page = Assert.Single(Pages(printed))
+        Dim page = Assert.Single(Ui.Pages(printed))
         Assert.Contains("成績表", page)
         Assert.Contains("成績表学科", page)
         Assert.Contains("学生氏名：表一郎", page)
@@ -78,7 +68,7 @@ Public Class ReportTests
                                            Ui.Get(Of CheckBox)(f, "CheckBox1").Checked = True
                                            printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                        End Sub)
-        Dim both = Pages(printed)
+        Dim both = Ui.Pages(printed)
         Assert.Equal(2, both.Length)
         Assert.Contains("学生氏名：表一郎", both(0))
         Assert.Contains("学生氏名：表二子", both(1))

@@ -70,12 +70,15 @@ namespace Harness
             });
         }
 
-        /// <summary>Runs a program once the connection is registered, as a user does after 026.</summary>
+        /// <summary>Runs a program once the connection is registered (through 026 when it is not yet), as a user does.</summary>
         public static void Run(Type mainForm, Action<Form> drive)
         {
-            var answer = Ui.Answer;
-            Register();
-            Ui.Answer = answer;
+            if (Setting("SQL_CN") == null || Setting("SQL_KANRI_CN") == null)
+            {
+                var answer = Ui.Answer;
+                Register();
+                Ui.Answer = answer;
+            }
             Ui.Program(mainForm, drive);
         }
 

@@ -2,7 +2,8 @@
 # Prepares this Linux host (as root, idempotent) to build and run the programs: Debian packages,
 # the ja_JP.UTF-8 locale, the MS font alias (fonts.conf), CUPS with the cups-pdf printer as
 # default printer, the stand-in for libgdiplus' printed text (stubs/gdiplus-print) with the Mono
-# config that maps to it, and Xvfb on :99 when DISPLAY is unset or :99 is not running.
+# config that maps to it, and Xvfb on :99 when DISPLAY is unset and no live Xvfb holds :99's lock
+# (a stale lock and socket left by an ended session are removed first).
 set -e
 cd "$(dirname "$0")"
 PKGS="gcc libc6-dev mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
@@ -33,7 +34,9 @@ if [ ! -e $print/bin/mono-config ] || [ $print/gdiplus-print.c -nt $print/bin/mo
     -Wl,--no-as-needed -l:libgdiplus.so.0 -l:libcairo.so.2 -ldl
   sed "/dll=\"gdiplus\(.dll\)\?\"/s|target=\"[^\"]*\"|target=\"$PWD/$print/bin/libgdiplus-print.so\"|" /etc/mono/config > $print/bin/mono-config
 fi
-if [ "${DISPLAY:-:99}" = ":99" ] && [ ! -e /tmp/.X11-unix/X99 ]; then
+pid=$(tr -d ' ' < /tmp/.X99-lock 2>/dev/null || true)
+if [ "${DISPLAY:-:99}" = ":99" ] && ! { [ -n "$pid" ] && kill -0 "$pid" 2>/dev/null; }; then
+  rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
   setsid Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 < /dev/null &
   for i in $(seq 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.2; done
 fi

@@ -70,10 +70,10 @@ namespace Harness
             });
         }
 
-        /// <summary>Runs a program once the connection is registered (through 026 when it is not yet), as a user does.</summary>
+        /// <summary>Runs a program once the connection is registered (through 026 when the registry does not yet point at this stand-in), as a user does.</summary>
         public static void Run(Type mainForm, Action<Form> drive)
         {
-            if (Setting("SQL_CN") == null || Setting("SQL_KANRI_CN") == null)
+            if (Setting("SQL_CN")?.Contains($",{Port};") != true || Setting("SQL_KANRI_CN") == null)
             {
                 var answer = Ui.Answer;
                 Register();

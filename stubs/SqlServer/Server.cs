@@ -275,17 +275,7 @@ sealed partial class Session(Server server, TcpClient client)
 
     /// <summary>A column's type: its declared type where it has one (int → int, nvarchar → nvarchar), else its values'.</summary>
     static SqlType TypeOf(string declared, List<object> values) =>
-        declared.Contains("bigint") ? SqlType.BigInt
-        : declared.Contains("int") ? SqlType.Int
-        : declared.Contains("char") || declared.Contains("text") ? SqlType.NVarChar
-        : declared is "float" or "real" || declared.Contains("double") ? SqlType.Float
-        : values.FirstOrDefault() switch
-        {
-            long => values.All(v => v is long l && l is >= int.MinValue and <= int.MaxValue) ? SqlType.Int : SqlType.BigInt,
-            double => SqlType.Float,
-            byte[] => SqlType.Binary,
-            _ => SqlType.NVarChar,
-        };
+        declared.Contains("int") || declared == "" && values.FirstOrDefault() is long ? SqlType.Int : SqlType.NVarChar;
 
     /// <summary>SQL Server's number and text for the SQLite errors the programs meet.</summary>
     static (int, string) Message(string sqlite)

@@ -144,9 +144,6 @@ sealed class Tds(NetworkStream stream)
             switch (types[i])
             {
                 case SqlType.Int: Byte(0x26); Byte(4); break;
-                case SqlType.BigInt: Byte(0x26); Byte(8); break;
-                case SqlType.Float: Byte(0x6D); Byte(8); break;
-                case SqlType.Binary: Byte(0xA5); UShort(8000); break;
                 default: Byte(0xE7); UShort(8000); Bytes(Collation); break;
             }
             BVarChar(names[i]);
@@ -159,16 +156,10 @@ sealed class Tds(NetworkStream stream)
                 var value = row[i] is DBNull ? null : row[i];
                 switch (types[i])
                 {
-                    case SqlType.Int when value == null:
-                    case SqlType.BigInt when value == null:
-                    case SqlType.Float when value == null:
-                        Byte(0);
-                        break;
-                    case SqlType.Int: Byte(4); Int((int)Number(value)); break;
-                    case SqlType.BigInt: Byte(8); Long(Number(value)); break;
-                    case SqlType.Float: Byte(8); Long(BitConverter.DoubleToInt64Bits(Convert.ToDouble(value))); break;
+                    case SqlType.Int when value == null: Byte(0); break;
+                    case SqlType.Int: Byte(4); Int(Number(value)); break;
                     default:
-                        var bytes = value == null ? null : value as byte[] ?? Encoding.Unicode.GetBytes(Convert.ToString(value, System.Globalization.CultureInfo.InvariantCulture));
+                        var bytes = value == null ? null : Encoding.Unicode.GetBytes(Convert.ToString(value, System.Globalization.CultureInfo.InvariantCulture));
                         UShort(bytes == null ? 0xFFFF : bytes.Length);
                         if (bytes != null) Bytes(bytes);
                         break;
@@ -181,16 +172,14 @@ sealed class Tds(NetworkStream stream)
     /// A value of an int column as SQL Server holds it: SQLite keeps text that is not a number as
     /// text, where SQL Server converts it ('' becomes 0).
     /// </summary>
-    static long Number(object value) => value switch
+    static int Number(object value) => value switch
     {
-        long l => l,
-        double d => (long)d,
-        string s => long.TryParse(s.Trim(), out var l) ? l : 0,
-        _ => Convert.ToInt64(value),
+        string s => int.TryParse(s.Trim(), out var i) ? i : 0,
+        _ => (int)Convert.ToInt64(value),
     };
 }
 
-enum SqlType { Int, BigInt, Float, NVarChar, Binary }
+enum SqlType { Int, NVarChar }
 
 /// <summary>Reads the parts of a client message: LOGIN7 fields and RPC parameters.</summary>
 sealed class Reader(byte[] data, int position = 0)
@@ -207,67 +196,27 @@ sealed class Reader(byte[] data, int position = 0)
     /// <summary>Skips ALL_HEADERS, which start SQL batch and RPC messages.</summary>
     public void SkipHeaders() => Position += BinaryPrimitives.ReadInt32LittleEndian(data.AsSpan(Position));
 
-    /// <summary>One RPC parameter: its name and its value as SQLite takes it (null for NULL).</summary>
+    /// <summary>
+    /// One RPC parameter: its name and its value as SQLite takes it (null for NULL). The programs
+    /// bind Integer (INTN) and String (NVARCHAR) values.
+    /// </summary>
     public (string Name, object Value) Parameter()
     {
         var name = Unicode(Byte());
         Byte(); // status flags
-        var type = Byte();
-        switch (type)
+        switch (Byte())
         {
-            case 0x30: return (name, (long)Byte());
-            case 0x34: return (name, (long)(short)UShort());
-            case 0x38: return (name, (long)Int());
-            case 0x7F: return (name, Long());
-            case 0x32: return (name, (long)Byte());
-            case 0x3E: return (name, BitConverter.Int64BitsToDouble(Long()));
-            case 0x26: case 0x68: case 0x6D: case 0x6F:
-                {
-                    Byte();
-                    var length = Byte();
-                    if (length == 0) return (name, null);
-                    if (type == 0x6D) return (name, length == 4 ? BitConverter.Int32BitsToSingle(Int()) : BitConverter.Int64BitsToDouble(Long()));
-                    if (type == 0x6F) return (name, DateTimeValue(length));
-                    var value = Bytes(length);
-                    Array.Resize(ref value, 8);
-                    var number = BitConverter.ToInt64(value);
-                    return (name, length switch { 1 => number, 2 => (short)number, 4 => (int)number, _ => number });
-                }
-            case 0x6A: case 0x6C:
-                {
-                    Byte();
-                    Byte();
-                    var scale = Byte();
-                    var length = Byte();
-                    if (length == 0) return (name, null);
-                    var positive = Byte() == 1;
-                    var magnitude = Bytes(length - 1);
-                    var value = (decimal)new System.Numerics.BigInteger(magnitude, isUnsigned: true) / (decimal)Math.Pow(10, scale);
-                    return (name, (double)(positive ? value : -value));
-                }
-            case 0xE7: case 0xEF: case 0xA7: case 0xAF: case 0xA5: case 0xAD:
-                {
-                    var max = UShort();
-                    if (type is not (0xA5 or 0xAD)) Bytes(5);
-                    var bytes = max == 0xFFFF ? Plp() : Short();
-                    if (bytes == null) return (name, null);
-                    return (name, type switch
-                    {
-                        0xA5 or 0xAD => bytes,
-                        0xA7 or 0xAF => Encoding.Latin1.GetString(bytes),
-                        _ => Encoding.Unicode.GetString(bytes),
-                    });
-                }
-            default:
+            case 0x26:
+                Byte();
+                return (name, Byte() == 0 ? null : (long)Int());
+            case 0xE7:
+                var max = UShort();
+                Bytes(5); // collation
+                var bytes = max == 0xFFFF ? Plp() : Short();
+                return (name, bytes == null ? null : Encoding.Unicode.GetString(bytes));
+            case var type:
                 throw new NotSupportedException($"The parameter {name} has a type (0x{type:X2}) that this server does not take.");
         }
-    }
-
-    string DateTimeValue(int length)
-    {
-        var days = length == 4 ? UShort() : Int();
-        var time = length == 4 ? UShort() * 60.0 : Int() / 300.0;
-        return new DateTime(1900, 1, 1).AddDays(days).AddSeconds(time).ToString("yyyy-MM-dd HH:mm:ss.fff");
     }
 
     byte[] Short()

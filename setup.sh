@@ -7,9 +7,11 @@
 set -e
 cd "$(dirname "$0")"
 PKGS="gcc libc6-dev mono-complete xvfb xauth locales fonts-ipafont-gothic fonts-ipafont-mincho cups printer-driver-cups-pdf poppler-utils imagemagick"
-if ! dpkg -s $PKGS >/dev/null 2>&1; then
+if [ "$(dpkg -s $PKGS 2>/dev/null | grep -c '^Status: install ok installed')" != "$(echo $PKGS | wc -w)" ]; then
   apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PKGS >/dev/null
+  # The packages' scripts run Mono's tools (gacutil), which fail without Mono's own config: MONO_CONFIG, as
+  # start.sh and test.sh set it, names the file this script writes below, missing on a fresh machine.
+  env -u MONO_CONFIG DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PKGS >/dev/null
 fi
 if ! locale -a | grep -qi '^ja_JP.utf8$'; then
   sed -i 's/^# *ja_JP.UTF-8/ja_JP.UTF-8/' /etc/locale.gen

@@ -234,6 +234,10 @@ Public Class Form1
             ' Each row is handled on its own; an error is shown with its row number and the loop
             ' moves on to the next row.
             Try
+                ' Implicit conversion from text; a non-numeric value throws and the row number is
+                ' reported before the stored student is touched.
+                Nyu_Year = ListView1.Items(i).SubItems(0).Text
+                No = ListView1.Items(i).SubItems(1).Text
                 Cm.Parameters.Clear()
                 Cm.CommandText = "DELETE FROM m_gakusei WHERE gakuid = @gakuid"
                 ' Removing any row with the same student number first makes a re-import replace
@@ -241,10 +245,6 @@ Public Class Form1
                 Cm.Parameters.AddWithValue("@gakuid", ListView1.Items(i).SubItems(2).Text)
                 Cm.ExecuteNonQuery()
 
-                ' Implicit conversion from text; a non-numeric value throws and the row number is
-                ' reported.
-                Nyu_Year = ListView1.Items(i).SubItems(0).Text
-                No = ListView1.Items(i).SubItems(1).Text
                 ' Only "在学" or "在" count as enrolled (0); any other text, including blank, gives
                 ' 1.
                 If ListView1.Items(i).SubItems(6).Text = "在学" Or ListView1.Items(i).SubItems(6).Text = "在" Then

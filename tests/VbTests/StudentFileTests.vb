@@ -91,6 +91,16 @@ Public Class StudentFileTests
     End Sub
 
     <Fact>
+    Public Sub KeepsTheStoredStudentOfARowThatDoesNotConvert()
+        Dim stored = "SELECT gakuid, nendo, syu_no, name FROM m_gakusei WHERE gakuid = 'T05005'"
+        Db.Query("DELETE FROM m_gakusei WHERE gakuid = 'T05005'")
+        Db.Query("INSERT INTO m_gakusei (gakuid, nendo, gakkaid, courseid, gakunen, classid, syu_no, name) VALUES ('T05005', 2024, 'E2', '00', 2, '03', 5, '入力五郎')")
+        Import(Header & "R6,5,T05005,入力五郎,ニュウリョク,2007年04月01日,在学,男,2025年04月01日,," & vbCrLf, Sub(f) Ui.Click(f, "Button2"))
+        Assert.StartsWith("次のエラーが発生したため登録できません。1行目", Ui.Messages(0))
+        Assert.Equal({"T05005|2024|5|入力五郎"}, Db.Rows(stored))
+    End Sub
+
+    <Fact>
     Public Sub RefusesALineOfTooFewColumnsNamingIt()
         Dim registrable As Boolean
         Import(Header & "2025,3,T05003,入力三郎,ニュウリョク,2007年04月01日,在学,男,2025年04月01日,," & vbCrLf &

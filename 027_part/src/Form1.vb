@@ -1221,6 +1221,9 @@ Public Class Form1
             DB_kyu(0).kaishi = MaskedTextBox6.Text
             DB_kyu(0).syuryou = MaskedTextBox7.Text
             DB_kyu(0).jiyuu = TextBox18.Text
+            ' The first entry now stands in slot 0, so the cursor is on it, as after a load of one entry.
+            DBcount_kyu = 1
+            Hcount_kyu = 1
         ElseIf Hcount_kyu = 1 Then
             DB_kyu(0).No = 0
             DB_kyu(0).kaishi = MaskedTextBox6.Text
@@ -1489,6 +1492,9 @@ Public Class Form1
             DB_zai(0).No = 0
             DB_zai(0).kaishi = MaskedTextBox5.Text
             DB_zai(0).jiyuu = TextBox17.Text
+            ' The first entry now stands in slot 0, so the cursor is on it, as after a load of one entry.
+            DBcount_zai = 1
+            Hcount_zai = 1
         ElseIf Hcount_zai = 1 Then
             DB_zai(0).No = 0
             DB_zai(0).kaishi = MaskedTextBox5.Text

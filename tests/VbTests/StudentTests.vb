@@ -168,4 +168,32 @@ Public Class StudentTests
                      Db.Rows("SELECT jyoutai, j_no, kaishi, syuryou, jiyuu FROM m_zaiseki WHERE gakuid = 'T27051' ORDER BY 1, 2"))
     End Sub
 
+    <Fact>
+    Public Sub KeepsTheFirstEntryOfANewHistoryOnNext()
+        Setup.Department("S8", "学生学科8")
+        Run(Sub(f)
+                Setup.EnterStudent(f, "T27061", "1", "2024", "次次郎", "ツギ", "2006年05月05日", "学生学科8", "2", "1組", "男")
+                Pick(f, "学生学科8", "T27061")
+                Ui.Choose(f, "TabControl2", "復学")
+                Ui.Type(f, "MaskedTextBox5", "2025年04月01日")
+                Ui.Type(f, "TextBox17", "回復")
+                Ui.Click(f, "Button10")
+                Ui.Type(f, "MaskedTextBox5", "2026年04月01日")
+                Ui.Type(f, "TextBox17", "再開")
+                Ui.Click(f, "Button14")
+                Ui.Choose(f, "TabControl2", "休学")
+                Ui.Type(f, "MaskedTextBox6", "2024年10月01日")
+                Ui.Type(f, "MaskedTextBox7", "2025年03月31日")
+                Ui.Type(f, "TextBox18", "療養")
+                Ui.Click(f, "Button11")
+                Ui.Type(f, "MaskedTextBox6", "2025年10月01日")
+                Ui.Type(f, "MaskedTextBox7", "2026年03月31日")
+                Ui.Type(f, "TextBox18", "留学")
+                Ui.Click(f, "Button15")
+            End Sub)
+        Assert.Equal({"0|0|2025年04月01日||回復", "0|1|2026年04月01日||再開",
+                      "1|0|2024年10月01日|2025年03月31日|療養", "1|1|2025年10月01日|2026年03月31日|留学"},
+                     Db.Rows("SELECT jyoutai, j_no, kaishi, syuryou, jiyuu FROM m_zaiseki WHERE gakuid = 'T27061' ORDER BY 1, 2"))
+    End Sub
+
 End Class

@@ -328,6 +328,9 @@ Public Class Form1
 
             Case DialogResult.No
 
+                ' Mono's print preview leaves its own preview controller on the document: hand it a
+                ' standard one, so that this prints to the printer.
+                PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController()
                 PrintDocument1.Print()
 
             Case Else

@@ -80,6 +80,9 @@ Public Class Form1
                 PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
                 PrintPreviewDialog1.ShowDialog()
             Case MsgBoxResult.No
+                ' Mono's print preview leaves its own preview controller on the document: hand it a
+                ' standard one, so that this prints to the printer.
+                PrintDocument1.PrintController = New StandardPrintController()
                 'プリント処理を実行します。
                 PrintDocument1.Print()
         End Select

@@ -433,6 +433,9 @@ Public Class Form1
             PrintPreviewDialog1.ShowDialog()
 
         ElseIf res = System.Windows.Forms.DialogResult.No Then
+            ' Mono's print preview leaves its own preview controller on the document: hand it a
+            ' standard one, so that this prints to the printer.
+            PrintDocument1.PrintController = New Printing.StandardPrintController()
             PrintDocument1.Print()
         End If
     End Sub

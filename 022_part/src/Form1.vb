@@ -453,6 +453,9 @@ Public Class Form1
                 PrintPreviewDialog1.PrintPreviewControl.Zoom = 1 'プレビュー表示
                 PrintPreviewDialog1.ShowDialog()
             Case Windows.Forms.DialogResult.No
+                ' Mono's print preview leaves its own preview controller on the document: hand it a
+                ' standard one, so that this prints to the printer.
+                PrintDocument1.PrintController = New Printing.StandardPrintController()
                 PrintDocument1.Print()
         End Select
 

@@ -251,6 +251,9 @@ Public Class Form1
                 PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
                 PrintPreviewDialog1.ShowDialog()
             Case DialogResult.No
+                ' Mono's print preview leaves its own preview controller on the document: hand it a
+                ' standard one, so that this prints to the printer.
+                PrintDocument1.PrintController = New Drawing.Printing.StandardPrintController()
                 PrintDocument1.Print()
             Case DialogResult.Cancel
         End Select

@@ -38,16 +38,20 @@ Public Class LedgerTests
     End Sub
 
     <Fact>
-    Public Sub PreviewsTheLedgerOnYesAndRefusesAnEmptyOne()
+    Public Sub PreviewsTheLedgerOnYesThenPrintsItAndRefusesAnEmptyOne()
         Log()
+        Dim printed As String = Nothing
         Db.Run(GetType(証明書発行台帳印刷.Form1), Sub(f)
                                                    Query(f, "成績証明書発行台帳")
                                                    Ui.Click(f, "Button1")
                                                    Ui.Choose(f, "ComboBox1", "卒業証明書発行台帳")
                                                    Ui.Click(f, "Button1")
+                                                   Ui.Answer = DialogResult.No
+                                                   printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                                End Sub)
-        Assert.Equal({"何も登録されていないので印刷できません。", "印刷プレビューを表示しますか？"}, Ui.Messages)
+        Assert.Equal({"何も登録されていないので印刷できません。", "印刷プレビューを表示しますか？", "印刷プレビューを表示しますか？"}, Ui.Messages)
         Assert.Single(Ui.Previews)
+        Assert.Contains("101令和8年11月18日T11001台帳卒子卒業", Ui.Pages(printed)(0))
     End Sub
 
 End Class

@@ -62,19 +62,35 @@ Public Class ListPrintTests
         Assert.Contains("90T30090一覧90", all(0))
     End Sub
 
+    ''' <summary>Previews (Yes), then prints (No) in the same run, and returns what was printed.</summary>
+    Private Shared Function PreviewThenPrint(f As Form) As String
+        Ui.Click(f, "Button1")
+        Assert.Single(Ui.Previews)
+        Ui.Answer = DialogResult.No
+        Return Ui.Printed(Sub() Ui.Click(f, "Button1"))
+    End Function
+
     <Fact>
-    Public Sub PreviewsBothListsOnYes()
+    Public Sub PreviewsBothListsAndTheLabelsOnYesThenPrintsThem()
         Students()
+        Dim addresses As String = Nothing, list As String = Nothing, labels As String = Nothing
         Db.Run(GetType(学生住所一覧印刷.Form1), Sub(f)
                                                 ChooseClass(f)
                                                 Ui.Choose(f, "ComboBox1", "保護者住所")
-                                                Ui.Click(f, "Button1")
+                                                addresses = PreviewThenPrint(f)
                                             End Sub)
         Db.Run(GetType(学生一覧印刷.Form1), Sub(f)
                                              ChooseClass(f)
-                                             Ui.Click(f, "Button1")
+                                             list = PreviewThenPrint(f)
                                          End Sub)
-        Assert.Single(Ui.Previews)
+        Db.Run(GetType(学生住所ラベル印刷.Form1), Sub(f)
+                                                  SearchLabels(f, Nothing)
+                                                  labels = PreviewThenPrint(f)
+                                              End Sub)
+        Assert.Contains("学生住所一覧（保護者住所）", Ui.Pages(addresses)(0))
+        Assert.Contains("一覧34", Ui.Pages(addresses)(0))
+        Assert.Contains("90T30090一覧90", Ui.Pages(list)(0))
+        Assert.Contains("札10様", Ui.Pages(labels)(0))
     End Sub
 
     Private Shared Sub SearchLabels(f As Form, gender As String)

@@ -77,8 +77,9 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub RefusesAReportWithNoScoresOfTheYearAndPreviewsOnYes()
+    Public Sub RefusesAReportWithNoScoresOfTheYearAndPreviewsOnYesThenPrints()
         Students()
+        Dim printed As String = Nothing
         Db.Run(GetType(成績表印刷.Form1), Sub(f)
                                            ChooseClass(f)
                                            Ui.Choose(f, "ComboBox1", "1")
@@ -88,9 +89,12 @@ Public Class ReportTests
                                            Ui.Choose(f, "ListView2", "1")
                                            Ui.Choose(f, "ListView2", "2")
                                            Ui.Click(f, "Button1")
+                                           Ui.Answer = DialogResult.No
+                                           printed = Ui.Printed(Sub() Ui.Click(f, "Button1"))
                                        End Sub)
-        Assert.Equal({"何も登録されていないので印刷できません。", "印刷プレビューを表示しますか？"}, Ui.Messages)
+        Assert.Equal({"何も登録されていないので印刷できません。", "印刷プレビューを表示しますか？", "印刷プレビューを表示しますか？"}, Ui.Messages)
         Assert.Single(Ui.Previews)
+        Assert.Contains("学生氏名：表二子", Assert.Single(Ui.Pages(printed)))
     End Sub
 
     <Fact>

@@ -191,6 +191,15 @@ Public Class Form1
 
     End Sub
 
+    Private Sub ComboBox10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox10.SelectedIndexChanged
+
+        ' Another course needs its rows loaded again: the address type is chosen anew.
+        ComboBox1.SelectedIndex = -1
+
+        Button1.Enabled = False
+
+    End Sub
+
     Private Sub ComboBox5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
 
         ComboBox1.SelectedIndex = -1
@@ -637,12 +646,14 @@ Public Class Form1
                 '印刷したポインタ数と最大行数が等しくなれば改ページする
                 e.HasMorePages = True
                 page_no = page_no + 1
+                rowfont.Dispose()
                 Exit Sub
             End If
 
         Next count
 
         '全ページ印刷を終了
+        rowfont.Dispose()
         e.HasMorePages = False
 
         ' Reset for the next print or preview run.

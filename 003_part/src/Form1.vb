@@ -203,7 +203,7 @@ Public Class Form1
 
             Dr.Close()
 
-            ' Issuing is allowed only after a successful lookup. A keypress in the student number
+            ' Issuing is allowed only after a successful lookup. A change of the student number
             ' turns it off again.
             Button2.Enabled = True
 
@@ -269,6 +269,9 @@ Public Class Form1
         ' inch.
         Dim pageUperY As Integer = Int(83 / 2.54)
 
+        ' The reprint shows the selected row's date; the issue date comes back after it, so a
+        ' later issue is recorded with it.
+        Dim issueDate As String = TextBox4.Text
         '号の代入とテキストボックス変換
         TextBox11.Text = ListView1.SelectedItems(0).SubItems(0).Text
         TextBox4.Text = ListView1.SelectedItems(0).SubItems(1).Text
@@ -278,6 +281,7 @@ Public Class Form1
             .Margins = New System.Drawing.Printing.Margins(pageUperY, pageUperY, pageUperY, pageUperY)
         End With
         PrintDocument1.Print()
+        TextBox4.Text = issueDate
 
         MessageBox.Show("証明書が再発行されました。", "印刷")
 
@@ -411,11 +415,12 @@ Public Class Form1
                 Exit Sub
         End Select
 
-        ' This matches on number and syoumeiid only. Every row with this number is removed,
-        ' whatever its gakuid or group.
+        ' This matches on number, syoumeiid and the listed student, so another student's row
+        ' with the same number stays.
         cmd.CommandText = "DELETE FROM m_syoumei_ri " _
             & "WHERE syoumeiid = 2 AND " _
-            & "syoumeino = @syoumeino"
+            & "syoumeino = @syoumeino AND gakuid = @gakuid"
+        cmd.Parameters.AddWithValue("@gakuid", TextBox1.Text)
         ' The button is enabled only while a row is selected, and MultiSelect is off, so item 0 is
         ' that row.
         cmd.Parameters.AddWithValue("@syoumeino", ListView1.SelectedItems(0).SubItems(0).Text)
@@ -466,7 +471,7 @@ Public Class Form1
     Private Sub TextBox1_MouseDown(sender As Object, e As MouseEventArgs) Handles TextBox1.MouseDown '全選択
         TextBox1.SelectAll()
     End Sub
-    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         ' Editing the student number after a lookup would record the new number against the old
         ' student's details, so issuing waits for a new search.
         Button2.Enabled = False

@@ -107,8 +107,8 @@ Public Class Form1
         Dim gakkaid As String
         Dim coureid As String
         Dim i As Integer
-        '学部学科必須
-        If ComboBox1.Text = "" Then
+        '学部学科必須、専攻・コース必須
+        If ComboBox1.Text = "" Or ComboBox10.SelectedIndex = -1 Then
             Exit Sub
         End If
 
@@ -117,8 +117,8 @@ Public Class Form1
         gakkaid = CType(ComboBox1.SelectedItem, ComboItem).ItemCode
         '専攻・コース
         coureid = String.Empty
-        ' Unlike the department, the course has no blank check here. Button3 is enabled only from
-        ' ComboBox10's change handler.
+        ' Button3 is enabled only from ComboBox10's change handler, which also runs when a new
+        ' department clears the courses, so the check above stops a search without a course.
         coureid = CType(ComboBox10.SelectedItem, ComboItem).ItemCode
 
         ListView1.Items.Clear()
@@ -323,23 +323,23 @@ Public Class Form1
                 End If
 
                 For i = 0 To (ListView1.Items.Count - 1)
-                    sw.Write(ListView1.Items(i).SubItems(0).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(1).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(2).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(3).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(4).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(5).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(6).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(7).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(8).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(9).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(10).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(11).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(12).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(13).Text & ",")
-                    sw.Write(ListView1.Items(i).SubItems(14).Text & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(0).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(1).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(2).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(3).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(4).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(5).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(6).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(7).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(8).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(9).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(10).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(11).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(12).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(13).Text) & ",")
+                    sw.Write(CsvField(ListView1.Items(i).SubItems(14).Text) & ",")
                     ' The last of the 16 fields ends the line with no trailing comma.
-                    sw.WriteLine(ListView1.Items(i).SubItems(15).Text)
+                    sw.WriteLine(CsvField(ListView1.Items(i).SubItems(15).Text))
                 Next
 
                 MessageBox.Show("ファイルを出力しました。", "ファイル出力")

@@ -87,7 +87,7 @@ Public Class Form1
         ListView1.Items.Clear()
         ComboBox2.SelectedIndex = -1
         ComboBox3.SelectedIndex = -1
-        ' Must follow the resets above, because resetting ComboBox3 re-enables Button1 through its
+        ' Must follow the resets above, because resetting ComboBox3 sets Button1 through its
         ' handler.
         Button1.Enabled = False
         Button2.Enabled = False
@@ -137,12 +137,12 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' Every change of this box enables file input, including a reset to -1 from another handler,
-    ''' so callers must reset it before disabling Button1.
+    ''' A change of this box enables file input once department, course, grade and class are all
+    ''' chosen, as registration reads all four. Callers reset it before disabling Button1.
     ''' </summary>
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         ListView1.Items.Clear()
-        Button1.Enabled = True
+        Button1.Enabled = ComboBox1.SelectedIndex <> -1 And ComboBox10.SelectedIndex <> -1 And ComboBox2.SelectedIndex <> -1 And ComboBox3.SelectedIndex <> -1
         Button2.Enabled = False
     End Sub
 
@@ -230,9 +230,12 @@ Public Class Form1
         Dim Nyu_Year As Integer
         Dim No As Integer
         Dim Sotsu_Flg As Integer
+        Dim Failed As Boolean = False
         For i As Integer = 0 To ListView1.Items.Count - 1
-            ' Each row is handled on its own; an error is shown with its row number and the loop
-            ' moves on to the next row.
+            ' Each row is handled on its own, its delete and insert in one transaction; an error
+            ' rolls the row back, is shown with its row number and the loop moves on to the next row.
+            Dim Tr As SqlTransaction = Cn.BeginTransaction()
+            Cm.Transaction = Tr
             Try
                 ' Implicit conversion from text; a non-numeric value throws and the row number is
                 ' reported before the stored student is touched.
@@ -272,15 +275,17 @@ Public Class Form1
                 Cm.Parameters.AddWithValue("@sotsuid", Sotsu_Flg)
                 Cm.Parameters.AddWithValue("@koukouid", ListView1.Items(i).SubItems(10).Text)
                 Cm.ExecuteNonQuery()
+                Tr.Commit()
             Catch ex As Exception
-
+                Tr.Rollback()
+                Failed = True
                 MessageBox.Show("次のエラーが発生したため登録できません。" & CStr(i + 1) & "行目" & vbCrLf & ex.Message, "登録")
             End Try
 
         Next
         Cm.Dispose()
-        ' Shown after the loop whether or not any row failed.
-        MessageBox.Show("登録しました。", "ファイル入力")
+        ' Shown only when every row was registered; a failed row has shown its own error.
+        If Not Failed Then MessageBox.Show("登録しました。", "ファイル入力")
     End Sub
 
     Private Sub ComboBox10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox10.SelectedIndexChanged

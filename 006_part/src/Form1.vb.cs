@@ -168,9 +168,14 @@ namespace 学生住所ファイル入力
 
 			SqlCommand command = Module1.Cn.CreateCommand();
 			SqlDataReader DR;
+			bool failed = false;
 
 			for (I = 0; I <= ListView1.Items.Count - 1; I++)
 			{
+				// The delete and the insert of a row stand or fall together, so a row that fails
+				// keeps the stored address.
+				SqlTransaction transaction = Module1.Cn.BeginTransaction();
+				command.Transaction = transaction;
 				try
 				{
 					// Parameters are cleared on every row, because the insert adds eight more to
@@ -213,12 +218,15 @@ namespace 学生住所ファイル入力
 						command.ExecuteNonQuery();
                     }
 					DR.Close();
+					transaction.Commit();
 				}
 
 				catch (Exception ex)
 				{
-					// A failing row is reported and skipped, and the loop goes on with the next
-					// row, so earlier rows stay saved.
+					// A failing row is rolled back, reported and skipped, and the loop goes on with
+					// the next row, so earlier rows stay saved.
+					transaction.Rollback();
+					failed = true;
 					MessageBox.Show("次のエラーが発生したため登録できません。" + (I + 1) + "行目" + "\r\n" + ex.Message, "登録");
 				}
 			}
@@ -227,7 +235,8 @@ namespace 学生住所ファイル入力
 
 			command.Dispose();
 
-			MessageBox.Show("登録しました。", "ファイル入力");
+			if (!failed)
+				MessageBox.Show("登録しました。", "ファイル入力");
 
 		}
 	}

@@ -282,54 +282,62 @@ Public Class Form1
             Dim drS As SqlDataReader = sqlCmd.ExecuteReader
             sqlCmd.Dispose()
             Dim i2 As Integer
-            While drS.Read()
-                ' Grows the array by one slot for each row read. Only entries 0 to DBcount-1 are
-                ' current after a search, so slots left over from an earlier student are never
-                ' printed.
-                ReDim Preserve DB(i2)
-                DB(i2).Gakuid = drS.Item("gakuid").ToString          '学生ID
-                DB(i2).Name = drS.Item("name").ToString             '学生名
-                DB(i2).K_Name = drS.Item("k_name").ToString         '科目名
-                DB(i2).Kubun = drS.Item("r_kubun").ToString         '必修選択区分
-                If drS.Item("tensu").ToString <> "" Then
-                    DB(i2).Tensu = drS.Item("tensu")                '点数
-                    ' Thresholds are checked from the highest down, so each score gets the first
-                    ' grade whose lower bound it reaches. With the defaults 80/70/60/0/0, a score
-                    ' of 75 gives 良 and 59 gives 不. The boxes are read at search time, so a
-                    ' threshold edited later has no effect until the next search. An empty box
-                    ' makes CType throw.
-                    If DB(i2).Tensu >= CType(TextBox23.Text, Integer) Then
-                        DB(i2).Handan = TextBox22.Text
-                    ElseIf DB(i2).Tensu >= CType(TextBox21.Text, Integer) Then
-                        DB(i2).Handan = TextBox20.Text
-                    ElseIf DB(i2).Tensu >= CType(TextBox19.Text, Integer) Then
-                        DB(i2).Handan = TextBox18.Text
-                    ElseIf DB(i2).Tensu >= CType(TextBox17.Text, Integer) Then
-                        DB(i2).Handan = TextBox16.Text
-                    ElseIf DB(i2).Tensu >= CType(TextBox15.Text, Integer) Then
-                        DB(i2).Handan = TextBox14.Text
-                    ElseIf DB(i2).Tensu <= -1 Then                    '-1点は授業中を表す得点
-                        DB(i2).Handan = "＊"
+            Try
+                While drS.Read()
+                    ' Grows the array by one slot for each row read. Only entries 0 to DBcount-1 are
+                    ' current after a search, so slots left over from an earlier student are never
+                    ' printed.
+                    ReDim Preserve DB(i2)
+                    DB(i2).Gakuid = drS.Item("gakuid").ToString          '学生ID
+                    DB(i2).Name = drS.Item("name").ToString             '学生名
+                    DB(i2).K_Name = drS.Item("k_name").ToString         '科目名
+                    DB(i2).Kubun = drS.Item("r_kubun").ToString         '必修選択区分
+                    If drS.Item("tensu").ToString <> "" Then
+                        DB(i2).Tensu = drS.Item("tensu")                '点数
+                        ' Thresholds are checked from the highest down, so each score gets the first
+                        ' grade whose lower bound it reaches. With the defaults 80/70/60/0/0, a score
+                        ' of 75 gives 良 and 59 gives 不. The boxes are read at search time, so a
+                        ' threshold edited later has no effect until the next search. An empty box
+                        ' makes CType throw, and the Catch below reports it.
+                        If DB(i2).Tensu >= CType(TextBox23.Text, Integer) Then
+                            DB(i2).Handan = TextBox22.Text
+                        ElseIf DB(i2).Tensu >= CType(TextBox21.Text, Integer) Then
+                            DB(i2).Handan = TextBox20.Text
+                        ElseIf DB(i2).Tensu >= CType(TextBox19.Text, Integer) Then
+                            DB(i2).Handan = TextBox18.Text
+                        ElseIf DB(i2).Tensu >= CType(TextBox17.Text, Integer) Then
+                            DB(i2).Handan = TextBox16.Text
+                        ElseIf DB(i2).Tensu >= CType(TextBox15.Text, Integer) Then
+                            DB(i2).Handan = TextBox14.Text
+                        ElseIf DB(i2).Tensu <= -1 Then                    '-1点は授業中を表す得点
+                            DB(i2).Handan = "＊"
+                        Else
+                            ' Reached only when the score is at least 0 but below the lowest
+                            ' threshold. With the default lowest bound of 0 this never happens.
+                            DB(i2).Handan = "未"
+                        End If
                     Else
-                        ' Reached only when the score is at least 0 but below the lowest
-                        ' threshold. With the default lowest bound of 0 this never happens.
-                        DB(i2).Handan = "未"
+                        ' DBNull.ToString gives "", so a student with no recorded score for a course
+                        ' lands here.
+                        DB(i2).Handan = "＊"                            '点数がNothingは授業中を表す"＊"
                     End If
-                Else
-                    ' DBNull.ToString gives "", so a student with no recorded score for a course
-                    ' lands here.
-                    DB(i2).Handan = "＊"                            '点数がNothingは授業中を表す"＊"
-                End If
-                i2 += 1
-                ' An entry whose grade label is empty is not counted. Stepping i2 back lets the
-                ' next row overwrite that slot, and DBcount stays one lower.
-                If DB(i2 - 1).Handan = "" Then
-                    ReDim Preserve DB(i2 - 1)
-                    i2 -= 1
-                End If
-            End While
-            DBcount = i2
-            drS.Close()
+                    i2 += 1
+                    ' An entry whose grade label is empty is not counted. Stepping i2 back lets the
+                    ' next row overwrite that slot, and DBcount stays one lower.
+                    If DB(i2 - 1).Handan = "" Then
+                        ReDim Preserve DB(i2 - 1)
+                        i2 -= 1
+                    End If
+                End While
+                DBcount = i2
+            Catch ex As Exception
+                ' A threshold box that does not convert (an empty one) stops the load: issuing waits
+                ' for a search that loads every grade.
+                Button2.Enabled = False
+                MessageBox.Show("次のエラーが発生したため入力できません。" & vbCrLf & ex.Message, "学生管理システム")
+            Finally
+                drS.Close()
+            End Try
         Else
             drT.Close()
 
@@ -364,10 +372,10 @@ Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         '証明書再発行
+        Dim issueDate As String = TextBox4.Text
         TextBox11.Text = ListView1.SelectedItems(0).SubItems(0).Text        '選択された発行番号を左下テキストボックスに表示
         ' Overwrites the issue number and date with the selected entry's, so the reprint shows the
-        ' original values. TextBox4 keeps that date until the next search, and a new issue made
-        ' before then is logged with it.
+        ' original values. The issue date comes back after printing, so a new issue is logged with it.
         TextBox4.Text = ListView1.SelectedItems(0).SubItems(1).Text         '選択された発行日を表示
 
         'もう一度印刷
@@ -379,6 +387,7 @@ Public Class Form1
             .Margins = New Margins(Margin, Margin, Margin, Margin)
         End With
         PrintDocument1.Print()
+        TextBox4.Text = issueDate
         MessageBox.Show("証明書が再発行されました。", "印刷")
 
     End Sub
@@ -616,6 +625,7 @@ Public Class Form1
                 '改頁して印刷
                 If CrLR = 150 Then
                     ev.HasMorePages = True
+                    Font9M.Dispose()
                     Exit Sub
                 End If
             End If
@@ -623,6 +633,7 @@ Public Class Form1
 
         ev.HasMorePages = False
         idx = 0
+        Font9M.Dispose()
     End Sub
 
     Private Sub TextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseDown
@@ -638,8 +649,9 @@ Public Class Form1
             Dim sqlCmd As SqlCommand
             sqlCmd = Cn.CreateCommand()
             sqlCmd.CommandText = "DELETE FROM m_syoumei_ri" _
-                              & " WHERE syoumeiid = 3 AND syoumeino = @syoumeino"
+                              & " WHERE syoumeiid = 3 AND syoumeino = @syoumeino AND gakuid = @gakuid"
             sqlCmd.Parameters.AddWithValue("@syoumeino", ListView1.SelectedItems(0).SubItems(0).Text)
+            sqlCmd.Parameters.AddWithValue("@gakuid", TextBox1.Text)
             Dim dr As SqlDataReader = sqlCmd.ExecuteReader
             sqlCmd.Dispose()
             dr.Close()
@@ -673,7 +685,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Any edit to the student ID disables issuing until a fresh search reloads the student and
         ' the grade list.
         Button2.Enabled = False

@@ -326,6 +326,9 @@ Public Class Form1
             Me.TextBox1.Visible = False
             Exit Sub
         End If
+        ' A score that is not a whole number, such as a lone or misplaced "-" or pasted text, is
+        ' not taken: the cell keeps its score, so saving never meets it.
+        If Me.TextBox1.Text <> "" AndAlso Not Integer.TryParse(Me.TextBox1.Text, Nothing) Then Exit Sub
         ' The edit changes only the list cell. Nothing reaches the database until Button1 is
         ' clicked.
         Me.ListView1.SelectedItems(0).SubItems(3).Text = Me.TextBox1.Text
@@ -387,7 +390,7 @@ Public Class Form1
                 SQLC.ExecuteNonQuery()
                 '成績テーブルに登録
                 If ListView1.Items(i).SubItems(3).Text <> "" Then
-                    ' CInt throws on score or year text that is not an integer.
+                    ' Scores in the list are whole numbers (TextBox1_Validated), as are the years.
                     t_tensu = CInt(Me.ListView1.Items(i).SubItems(3).Text)
                     t_gakunen = CInt(Me.ListView1.Items(i).SubItems(4).Text)
 

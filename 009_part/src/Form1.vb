@@ -209,7 +209,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        ' A reissue reuses the number and date of the selected row, not the current date.
+        ' A reissue reuses the number and date of the selected row, not the current date. The
+        ' issue date comes back after printing, so a later issue is stored with it.
+        Dim issueDate As String = TextBox4.Text
         TextBox11.Text = ListView1.SelectedItems(0).SubItems(0).Text
         TextBox4.Text = ListView1.SelectedItems(0).SubItems(1).Text
 
@@ -223,6 +225,7 @@ Public Class Form1
         pagesettng1.Margins = New System.Drawing.Printing.Margins(mgn, mgn, mgn, mgn)
 
         PrintDocument1.Print()
+        TextBox4.Text = issueDate
 
         MessageBox.Show("証明書が再発行されました。", "印刷")
 
@@ -358,6 +361,7 @@ Public Class Form1
 
         End With
 
+        font10.Dispose()
         '後処理
         e.HasMorePages = False
 
@@ -383,8 +387,9 @@ Public Class Form1
         Dim CMD1 As System.Data.SqlClient.SqlCommand = Cn.CreateCommand()
         CMD1.CommandText = "DELETE FROM m_syoumei_ri " &
                         "WHERE syoumeiid = 0" &
-                            " AND syoumeino = @syoumeino"
+                            " AND syoumeino = @syoumeino AND gakuid = @gakuid"
         CMD1.Parameters.AddWithValue("@syoumeino", ListView1.SelectedItems(0).SubItems(0).Text)
+        CMD1.Parameters.AddWithValue("@gakuid", TextBox1.Text)
         Dim DR1 As SqlDataReader = CMD1.ExecuteReader()
         CMD1.Dispose()
         DR1.Close()
@@ -417,8 +422,8 @@ Public Class Form1
         Button4.Enabled = False
     End Sub
 
-    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
-        ' Any keystroke in the number box turns off issuing, so a certificate can only be issued
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
+        ' Any change of the number box turns off issuing, so a certificate can only be issued
         ' for the number last searched.
         Button2.Enabled = False
     End Sub

@@ -145,9 +145,8 @@ Public Class Form1
             Dim Cm As SqlCommand = Cn.CreateCommand()
             'データベースから削除
             Cm.CommandText = "DELETE FROM m_kamoku WHERE kamokuid = @id"
-            ' The key is taken from TextBox1, which the selection handler fills from the chosen
-            ' row; the selection only decides whether the delete runs.
-            Cm.Parameters.AddWithValue("@id", TextBox1.Text)
+            ' The key is the chosen row's ID, even when TextBox1 was edited since the selection.
+            Cm.Parameters.AddWithValue("@id", ListBox1.SelectedItem.ToString.Substring(0, 5))
             Cm.ExecuteNonQuery()
 
             'データベース検索と読み込み

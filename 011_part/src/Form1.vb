@@ -261,10 +261,12 @@ Public Class Form1
             If j <> DBcount - 1 AndAlso CNT = DB_LINE Then
                 e.HasMorePages = True
                 Page = Page + 1
+                fnt.Dispose()
                 Exit Sub
             End If
         Next
 
+        fnt.Dispose()
         e.HasMorePages = False
         CNL = 0
         Page = 1

@@ -296,7 +296,8 @@ Public Class Form1
     '-  戻値：なし
     '-----------------------------------------------------------------------------------------------------
     Private Sub ComboBox4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox4.SelectedIndexChanged
-        Button5.Enabled = True
+        ' Copying enables saving under the pattern of ComboBox1, so it waits until one is chosen.
+        Button5.Enabled = ComboBox1.SelectedIndex <> -1
     End Sub
 
     '-----------------------------------------------------------------------------------------------------

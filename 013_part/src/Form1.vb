@@ -145,10 +145,9 @@ Public Class Form1
 
             Dim Cm As SqlCommand
             Cm = Cn.CreateCommand
-            Cm.Parameters.AddWithValue("@koukouid", TextBox1.Text)
+            Cm.Parameters.AddWithValue("@koukouid", ListBox1.SelectedItem.ToString.Substring(0, 6))
             Cm.Parameters.AddWithValue("@todoufukenid", todoufukenid)
-            ' The row removed is the one whose ID is in TextBox1, which selecting a list item
-            ' fills.
+            ' The row removed is the selected list item's ID, even when TextBox1 was edited since.
             Cm.CommandText = "DELETE FROM m_koukou WHERE koukouid = @koukouid"
             Cm.ExecuteNonQuery()
             Cm.CommandText = "SELECT * FROM m_koukou WHERE todoufukenid = @todoufukenid"

@@ -1046,10 +1046,13 @@ namespace 履修パターン設定
                 return;
             }
 
+            // SelectedIndexChanged also fires when SelectedIndex goes to -1 (a row whose pattern
+            // matches no item), and then the row keeps its pattern.
+            if (ComboBox4.SelectedIndex == -1)
+                return;
+
             // カレントアイテムにコンボボックスの表示を設定する
             code = string.Empty;
-            // SelectedIndexChanged also fires when SelectedIndex goes to -1, in which case
-            // SelectedItem is null and this cast would throw.
             code = ((ComboItem)ComboBox4.SelectedItem).ItemCode;
             ListView1.SelectedItems[0].SubItems[2].Text = code;
             ListView1.SelectedItems[0].SubItems[3].Text = ComboBox4.Text;
@@ -1117,16 +1120,15 @@ namespace 履修パターン設定
         private void ComboBox5_SelectedIndexChanged(object sender, EventArgs e)
         {
             ComboBox4.Visible = false;
-            // Any change of the bulk-pattern combo enables the apply-to-all button.
-            Button2.Enabled = true;
+            // A chosen bulk pattern enables the apply-to-all button; a reset to -1 disables it.
+            Button2.Enabled = ComboBox5.SelectedIndex != -1;
         }
 
         private void Button2_Click(object sender, EventArgs e)
         {
             string code;
             string name;
-            // Button2 is enabled only after ComboBox5 changes selection, but SelectedIndex can
-            // still be -1 there, which would make this null.
+            // Button2 is enabled only while ComboBox5 has a selection.
             var wComboItem_code = ((ComboItem)ComboBox5.SelectedItem);
             code = wComboItem_code.ItemCode;
             name = wComboItem_code.ItemName;

@@ -543,11 +543,15 @@ Public Class Form1
             If Not MoziRetu = DBcount - 1 Then
                 If LineCount = DB_LINE Then
                     e.HasMorePages = True
+                    DefaultHonbun.Dispose()
+                    DefaultFont.Dispose()
                     Exit Sub
                 End If
             End If
         Next
 
+        DefaultHonbun.Dispose()
+        DefaultFont.Dispose()
         e.HasMorePages = False
         ' The reset is required here. Print preview also runs every page, so without it a print
         ' started after a preview would begin past the end.

@@ -191,7 +191,8 @@ Public Class Form1
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' Reprint takes the number and date from the selected history row, so the page shows the
-        ' original issue. It adds no history row.
+        ' original issue. It adds no history row, and the issue date comes back after printing.
+        Dim issueDate As String = TextBox4.Text
         TextBox11.Text = ListView1.SelectedItems.Item(0).SubItems.Item(0).Text    '発行者号
         TextBox4.Text = ListView1.SelectedItems.Item(0).SubItems.Item(1).Text     '発行日
         '卒業証書印刷
@@ -202,6 +203,7 @@ Public Class Form1
         pps.Landscape = False                       '縦印刷を指定
         pps.Margins = New Printing.Margins(pmgs, pmgs, pmgs, pmgs)   '余白
         PrintDocument1.Print()
+        TextBox4.Text = issueDate
         MessageBox.Show("証明書が再発行されました。", "印刷")
     End Sub
 
@@ -307,6 +309,7 @@ Public Class Form1
             .DrawString(TextBox7.Text & "　" & TextBox8.Text, B2, Brushes.Black, 500, 900)       '学校役職名
 
         End With
+        B2.Dispose()
         ' A certificate is always one page.
         e.HasMorePages = False
         N = 0
@@ -327,8 +330,9 @@ Public Class Form1
 
         If selectResult = DialogResult.Yes Then
             Dim Sqlcmd As SqlCommand = Cn.CreateCommand
-            Sqlcmd.CommandText = "DELETE FROM m_syoumei_ri WHERE syoumeiid = 1 AND syoumeino = @syoumeino"      'ヘッダー明細を削除
+            Sqlcmd.CommandText = "DELETE FROM m_syoumei_ri WHERE syoumeiid = 1 AND syoumeino = @syoumeino AND gakuid = @gakuid"      'ヘッダー明細を削除
             Sqlcmd.Parameters.AddWithValue("@syoumeino", ListView1.SelectedItems.Item(0).SubItems.Item(0).Text)
+            Sqlcmd.Parameters.AddWithValue("@gakuid", TextBox1.Text)
 
             Dim Rd0 As SqlDataReader = Sqlcmd.ExecuteReader
             Sqlcmd.Dispose()
@@ -360,10 +364,10 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Any keystroke in the student number disables issuing until the student is searched again.
+    ''' Any change of the student number disables issuing until the student is searched again.
     ''' The displayed details may then belong to another number.
     ''' </summary>
-    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         Button2.Enabled = False
     End Sub
 

@@ -170,9 +170,8 @@ Public Class Form1
             cmd1 = Cn.CreateCommand
 
             cmd1.CommandText = "DELETE FROM m_course WHERE courseid = @courseid AND gakkaid = @gakkaid"
-            ' The course deleted is whatever TextBox1 holds, which is filled from the selected
-            ' row. Editing it after selecting changes which row is removed.
-            cmd1.Parameters.AddWithValue("@courseid", TextBox1.Text)
+            ' The course deleted is the selected row's ID, even when TextBox1 was edited since.
+            cmd1.Parameters.AddWithValue("@courseid", ListBox1.SelectedItem.ToString.Substring(0, 2))
             cmd1.Parameters.AddWithValue("@gakkaid", gakkaid)
             cmd1.ExecuteNonQuery()
             cmd1.CommandText = ("SELECT * FROM m_course WHERE gakkaid = @gakkaid")          'SQL文

@@ -247,6 +247,7 @@ Public Class Form1
         ' arrives when the selection is cleared.
         If ListView2.SelectedItems.Count = 0 Then
             TextBox1.Visible = False
+            Button1.Enabled = False
             Exit Sub
         End If
 
@@ -330,6 +331,9 @@ Public Class Form1
             Exit Sub
         End If
 
+        ' A score that is not a whole number, such as a lone or misplaced "-" or pasted text, is
+        ' not taken: the cell keeps its score, so saving never meets it.
+        If TextBox1.Text <> "" AndAlso Not Integer.TryParse(TextBox1.Text, Nothing) Then Exit Sub
         ' This is the only path by which a typed score reaches the list before saving.
         ListView1.SelectedItems(0).SubItems(2).Text = TextBox1.Text
 
@@ -378,8 +382,8 @@ Public Class Form1
 
 
             If Not ListView1.Items(i).SubItems(2).Text = "" Then
-                ' Conversion runs after this row's delete. A score that is not a valid Integer,
-                ' such as a lone "-", throws here and leaves this subject with no grade.
+                ' Conversion runs after this row's delete. Scores in the list are whole numbers
+                ' (TextBox1_Validated), so it does not throw.
                 val = CType(ListView1.Items(i).SubItems(2).Text, Integer)
                 reval = CType(ListView1.Items(i).SubItems(3).Text, Integer)
                 '入力がある場合はデータ再登録

@@ -123,8 +123,8 @@ Public Class Form1
         If ListBox1.SelectedIndex >= 0 Then '指定されたレコードの削除
             Dim Cm As SqlCommand = Cn.CreateCommand()
             Cm.CommandText = "DELETE FROM m_todoufuken WHERE todoufukenid = @id"
-            ' The row deleted is the one whose ID is in TextBox1, which selecting an item fills.
-            Cm.Parameters.AddWithValue("@id", TextBox1.Text)
+            ' The row deleted is the selected item's ID, even when TextBox1 was edited since.
+            Cm.Parameters.AddWithValue("@id", ListBox1.SelectedItem.ToString.Substring(0, 2))
             Cm.ExecuteNonQuery()
 
             '都道府県テーブルより、全レコードの読込み

@@ -112,5 +112,14 @@ Public Module Module1
         iv = deriveBytes.GetBytes(blockSize \ 8)
     End Sub
 
+    ''' <summary>
+    ''' One field of an exported CSV line: a field holding a comma, a double quote or a line break
+    ''' is put in double quotes, its own quotes doubled, so the columns stay in place.
+    ''' </summary>
+    Public Function CsvField(text As String) As String
+        If text.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return text
+        Return """" & text.Replace("""", """""") & """"
+    End Function
+
 
 End Module

@@ -343,14 +343,14 @@ Public Class Form1
                     sw.WriteLine("科目,科目名,No,学生番号,学生氏名,点数,必選,学年")
 
                     For i = 0 To ListView1.Items.Count - 1
-                        sw.Write(ListView1.Items(i).SubItems(0).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(1).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(2).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(3).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(4).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(5).Text & ",")
-                        sw.Write(ListView1.Items(i).SubItems(6).Text & ",")
-                        sw.WriteLine(ListView1.Items(i).SubItems(7).Text)
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(0).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(1).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(2).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(3).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(4).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(5).Text) & ",")
+                        sw.Write(CsvField(ListView1.Items(i).SubItems(6).Text) & ",")
+                        sw.WriteLine(CsvField(ListView1.Items(i).SubItems(7).Text))
                     Next
                     MessageBox.Show("ファイルを出力しました。", "ファイル出力")
 

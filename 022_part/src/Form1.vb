@@ -311,38 +311,45 @@ Public Class Form1
             sqlcm.Dispose()
 
             Dim DbCnt As Integer = 0
-            While sqldr.Read = True
-                ' DB grows one row at a time. Ratings are fixed here, so threshold changes show
-                ' only after the student or class is loaded again.
-                ReDim Preserve DB(DbCnt)
-                DB(DbCnt).Gakuid = sqldr("gakuid").ToString
-                DB(DbCnt).Name = sqldr("name").ToString
-                DB(DbCnt).K_Name = sqldr("k_name").ToString
-                DB(DbCnt).Tensu = CInt(sqldr("tensu"))
-                DB(DbCnt).gakunen = CInt(sqldr("r_gakunen"))
-                ' Thresholds are tested from the highest down, and the first one met wins. With
-                ' the defaults 80/70/60/0, a score of 75 gets TextBox3 and 59 gets TextBox7. CInt
-                ' raises an exception if a threshold box is empty.
-                If DB(DbCnt).Tensu >= CInt(TextBox1.Text) Then
-                    DB(DbCnt).Handan = TextBox2.Text
-                ElseIf DB(DbCnt).Tensu >= CInt(TextBox4.Text) Then
-                    DB(DbCnt).Handan = TextBox3.Text
-                ElseIf DB(DbCnt).Tensu >= CInt(TextBox6.Text) Then
-                    DB(DbCnt).Handan = TextBox5.Text
-                ElseIf DB(DbCnt).Tensu >= CInt(TextBox8.Text) Then
-                    DB(DbCnt).Handan = TextBox7.Text
-                Else
-                    DB(DbCnt).Handan = TextBox9.Text
-                End If
+            Try
+                While sqldr.Read = True
+                    ' DB grows one row at a time. Ratings are fixed here, so threshold changes show
+                    ' only after the student or class is loaded again.
+                    ReDim Preserve DB(DbCnt)
+                    DB(DbCnt).Gakuid = sqldr("gakuid").ToString
+                    DB(DbCnt).Name = sqldr("name").ToString
+                    DB(DbCnt).K_Name = sqldr("k_name").ToString
+                    DB(DbCnt).Tensu = CInt(sqldr("tensu"))
+                    DB(DbCnt).gakunen = CInt(sqldr("r_gakunen"))
+                    ' Thresholds are tested from the highest down, and the first one met wins. With
+                    ' the defaults 80/70/60/0, a score of 75 gets TextBox3 and 59 gets TextBox7. CInt
+                    ' raises an exception if a threshold box is empty, which the Catch below reports.
+                    If DB(DbCnt).Tensu >= CInt(TextBox1.Text) Then
+                        DB(DbCnt).Handan = TextBox2.Text
+                    ElseIf DB(DbCnt).Tensu >= CInt(TextBox4.Text) Then
+                        DB(DbCnt).Handan = TextBox3.Text
+                    ElseIf DB(DbCnt).Tensu >= CInt(TextBox6.Text) Then
+                        DB(DbCnt).Handan = TextBox5.Text
+                    ElseIf DB(DbCnt).Tensu >= CInt(TextBox8.Text) Then
+                        DB(DbCnt).Handan = TextBox7.Text
+                    Else
+                        DB(DbCnt).Handan = TextBox9.Text
+                    End If
 
-                DbCnt += 1
+                    DbCnt += 1
 
-            End While
-            ' Elements past DBcount may be left over from an earlier, larger load. Printing reads
-            ' only up to DBcount - 1.
-            DBcount = DbCnt
-
-            sqldr.Close()
+                End While
+                ' Elements past DBcount may be left over from an earlier, larger load. Printing reads
+                ' only up to DBcount - 1.
+                DBcount = DbCnt
+            Catch ex As Exception
+                ' A threshold box that does not convert (an empty one) stops the load, and printing
+                ' stays off.
+                MessageBox.Show("次のエラーが発生したため入力できません。" & vbCrLf & ex.Message, "成績表")
+                Exit Sub
+            Finally
+                sqldr.Close()
+            End Try
             Button1.Enabled = True
         End If
     End Sub
@@ -397,32 +404,39 @@ Public Class Form1
         sqlcm.Dispose()
 
         Dim DbCnt As Integer = 0
-        While sqldr.Read = True
+        Try
+            While sqldr.Read = True
 
-            ReDim Preserve DB(DbCnt)
-            DB(DbCnt).Gakuid = sqldr("gakuid").ToString
-            DB(DbCnt).Name = sqldr("name").ToString
-            DB(DbCnt).K_Name = sqldr("k_name").ToString
-            DB(DbCnt).Tensu = CInt(sqldr("tensu"))
-            DB(DbCnt).gakunen = CInt(sqldr("r_gakunen"))
-            If DB(DbCnt).Tensu >= CInt(TextBox1.Text) Then
-                DB(DbCnt).Handan = TextBox2.Text
-            ElseIf DB(DbCnt).Tensu >= CInt(TextBox4.Text) Then
-                DB(DbCnt).Handan = TextBox3.Text
-            ElseIf DB(DbCnt).Tensu >= CInt(TextBox6.Text) Then
-                DB(DbCnt).Handan = TextBox5.Text
-            ElseIf DB(DbCnt).Tensu >= CInt(TextBox8.Text) Then
-                DB(DbCnt).Handan = TextBox7.Text
-            Else
-                DB(DbCnt).Handan = TextBox9.Text
-            End If
+                ReDim Preserve DB(DbCnt)
+                DB(DbCnt).Gakuid = sqldr("gakuid").ToString
+                DB(DbCnt).Name = sqldr("name").ToString
+                DB(DbCnt).K_Name = sqldr("k_name").ToString
+                DB(DbCnt).Tensu = CInt(sqldr("tensu"))
+                DB(DbCnt).gakunen = CInt(sqldr("r_gakunen"))
+                If DB(DbCnt).Tensu >= CInt(TextBox1.Text) Then
+                    DB(DbCnt).Handan = TextBox2.Text
+                ElseIf DB(DbCnt).Tensu >= CInt(TextBox4.Text) Then
+                    DB(DbCnt).Handan = TextBox3.Text
+                ElseIf DB(DbCnt).Tensu >= CInt(TextBox6.Text) Then
+                    DB(DbCnt).Handan = TextBox5.Text
+                ElseIf DB(DbCnt).Tensu >= CInt(TextBox8.Text) Then
+                    DB(DbCnt).Handan = TextBox7.Text
+                Else
+                    DB(DbCnt).Handan = TextBox9.Text
+                End If
 
-            DbCnt += 1
+                DbCnt += 1
 
-        End While
-        DBcount = DbCnt
-
-        sqldr.Close()
+            End While
+            DBcount = DbCnt
+        Catch ex As Exception
+            ' A threshold box that does not convert (an empty one) stops the load, and printing
+            ' stays off.
+            MessageBox.Show("次のエラーが発生したため入力できません。" & vbCrLf & ex.Message, "成績表")
+            Exit Sub
+        Finally
+            sqldr.Close()
+        End Try
         Button1.Enabled = True
 
     End Sub
@@ -577,12 +591,14 @@ Public Class Form1
             If T_col <> DBcount - 1 Then '最終行
                 If DB(T_col).Gakuid <> DB(T_col + 1).Gakuid Then '学生番号が異なる
                     e.HasMorePages = True
+                    g10mincho.Dispose()
                     Exit Sub
                 Else
                     ' 170 is two blocks of DB_LINE rows. A student with more rows carries on to
                     ' the next page, under a header for the same student.
                     If LineCnt = 170 Then '改頁のため
                         e.HasMorePages = True
+                        g10mincho.Dispose()
                         Exit Sub
                     End If
                 End If
@@ -590,6 +606,7 @@ Public Class Form1
 
         Next
 
+        g10mincho.Dispose()
         e.HasMorePages = False
         printStartNUM = 0 '印字開始位置
     End Sub

@@ -350,11 +350,13 @@ Public Class Form1
             If j <> DBcount - 1 Then
                 If cnt = DB_LINE Then
                     e.HasMorePages = True
+                    rfont.Dispose()
                     Exit Sub
                 End If
             End If
         Next
 
+        rfont.Dispose()
         e.HasMorePages = False
         rec = 0
 

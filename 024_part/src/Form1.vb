@@ -116,6 +116,7 @@ Public Class Form1
     Private Sub ListView2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView2.SelectedIndexChanged
         If ListView2.SelectedItems.Count = 0 Then
             TextBox1.Visible = False
+            Button1.Enabled = False
             Exit Sub
         End If
 
@@ -197,6 +198,9 @@ Public Class Form1
             TextBox1.Visible = False
             Exit Sub
         End If
+        ' A score that is not a whole number, such as a lone or misplaced "-" or pasted text, is
+        ' not taken: the cell keeps its score, so saving never meets it.
+        If TextBox1.Text <> "" AndAlso Not Integer.TryParse(TextBox1.Text, Nothing) Then Exit Sub
         ' Edited scores live only in column 2 until the register button writes them.
         ListView1.SelectedItems(0).SubItems(2).Text = TextBox1.Text
     End Sub
@@ -320,7 +324,7 @@ Public Class Form1
         '登録ボタンイネーブル
         Button1.Enabled = False
 
-        If ComboBox3.Text <> "" Then
+        If ComboBox3.Text <> "" And ComboBox10.SelectedIndex <> -1 Then
             '宣言
             Dim Cm As SqlClient.SqlCommand
             Dim Dr As SqlClient.SqlDataReader

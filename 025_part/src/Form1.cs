@@ -171,9 +171,9 @@ namespace 学科マスタメンテナンス
             {
                 var withBlock = Module1.Cn.CreateCommand();
                 withBlock.CommandText = "DELETE FROM m_gakka WHERE gakkaid = @gakkaid";
-                // The row removed is the ID in TextBox1. Selecting a line fills TextBox1 with that
-                // ID, but the user may have edited it since.
-                withBlock.Parameters.AddWithValue("@gakkaid", TextBox1.Text);
+                // The row removed is the selected line's ID (its first two characters), even when
+                // TextBox1 was edited since the line was selected.
+                withBlock.Parameters.AddWithValue("@gakkaid", ListBox1.SelectedItem.ToString().Substring(0, 2));
                 withBlock.ExecuteNonQuery();
 
                 // テーブルを取得

@@ -384,6 +384,12 @@ Public Class Form1
         ElseIf ComboBox7.Text = "" Then
             MessageBox.Show("クラスを選択してください。", "学生管理")
             Exit Sub
+        ElseIf ComboBox11.SelectedIndex = -1 Then
+            MessageBox.Show("コース・専攻を選択してください。", "学生管理")
+            Exit Sub
+        ElseIf ComboBox9.SelectedIndex = -1 Then
+            MessageBox.Show("在籍区分を選択してください。", "学生管理")
+            Exit Sub
         End If
         '各変数にデータ集積
         Dim gakka As String = String.Empty
@@ -1157,11 +1163,11 @@ Public Class Form1
             Cm.CommandText = "INSERT INTO m_zaiseki (gakuid,jyoutai,j_no,kaishi,jiyuu)" & _
                                " VALUES ( @gakuid,3,0,@kaishi,@jiyuu)"
             Cm.ExecuteNonQuery()
+            MessageBox.Show("除籍情報を登録しました。", "学生管理")
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したため登録できません。" & vbCrLf & ex.Message, "登録")
         End Try
         Cm.Dispose()
-        MessageBox.Show("除籍情報を登録しました。", "学生管理")
     End Sub
 
     ''' <summary>
@@ -1192,11 +1198,11 @@ Public Class Form1
             Cm.CommandText = "INSERT INTO m_zaiseki (gakuid,jyoutai,j_no,kaishi,jiyuu)" & _
                                " VALUES ( @gakuid,2,0,@kaishi,@jiyuu)"
             Cm.ExecuteNonQuery()
+            MessageBox.Show("退学情報を登録しました。", "学生管理")
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したため登録できません。" & vbCrLf & ex.Message, "登録")
         End Try
         Cm.Dispose()
-        MessageBox.Show("退学情報を登録しました。", "学生管理")
     End Sub
 
     ''' <summary>
@@ -1469,10 +1475,10 @@ Public Class Form1
             DBcount_kyu = intProDR
             Hcount_kyu = intProDR
             DR.Close()
+            MessageBox.Show("休学情報を登録しました。", "学生管理")
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したため登録できません。" & vbCrLf & ex.Message, "登録")
         End Try
-        MessageBox.Show("休学情報を登録しました。", "学生管理")
     End Sub
 
     ''' <summary>
@@ -1709,10 +1715,10 @@ Public Class Form1
             DBcount_zai = intProDR
             Hcount_zai = intProDR
             DR.Close()
+            MessageBox.Show("復学情報を登録しました。", "学生管理")
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したため登録できません。" & vbCrLf & ex.Message, "登録")
         End Try
-        MessageBox.Show("復学情報を登録しました。", "学生管理")
     End Sub
 
     ''' <summary>

@@ -119,6 +119,7 @@ sealed partial class Session(Server server, TcpClient client)
                     case Tds.Login7: if (!Login(data)) return; break;
                     case Tds.SqlBatch: Batch(data); break;
                     case Tds.Rpc: Rpc(data); break;
+                    case Tds.TransactionManager: Transaction(data); break;
                     case Tds.Attention: tds.Done(Tds.Attended); tds.Send(); break;
                 }
             }
@@ -213,6 +214,25 @@ sealed partial class Session(Server server, TcpClient client)
         tds.Send();
     }
 
+    /// <summary>SqlTransaction's begin, commit and rollback: the session's SQLite transaction, its descriptor the spid.</summary>
+    void Transaction(byte[] data)
+    {
+        var r = new Reader(data);
+        r.SkipHeaders();
+        var request = r.UShort();
+        lock (server.Gate)
+        {
+            using var command = db.CreateCommand();
+            command.CommandText = request switch { 5 => "BEGIN", 7 => "COMMIT", 8 => "ROLLBACK", _ => throw new NotSupportedException($"Transaction request {request}") };
+            command.ExecuteNonQuery();
+        }
+        var descriptor = BitConverter.GetBytes((long)Spid);
+        if (request == 5) tds.EnvChange(8, descriptor, []);
+        else tds.EnvChange(request == 7 ? 9 : 10, [], descriptor);
+        tds.Done(0);
+        tds.Send();
+    }
+
     /// <summary>Runs each statement and writes its result; on an error writes it and stops. False on an error.</summary>
     bool Execute(string sql, List<(string Name, object Value)> parameters, int done)
     {
@@ -290,6 +310,7 @@ sealed partial class Session(Server server, TcpClient client)
                 (2627, $"Violation of PRIMARY KEY constraint 'PK_{table}'. Cannot insert duplicate key in object 'dbo.{table}'."),
             _ when text.StartsWith("NOT NULL constraint failed") =>
                 (515, $"Cannot insert the value NULL into column '{name.Split('.')[^1]}', table 'dbo.{table}'; column does not allow nulls. INSERT fails."),
+            _ when text.StartsWith("CHECK constraint failed") => (8152, "String or binary data would be truncated."),
             _ when text.StartsWith("no such table") => (208, $"Invalid object name '{name}'."),
             _ when text.StartsWith("no such column") => (207, $"Invalid column name '{name}'."),
             _ when text.StartsWith("ambiguous column name") => (209, $"Ambiguous column name '{name}'."),

@@ -6,6 +6,7 @@ namespace SqlServer;
 /// Rewrites the T-SQL forms that the programs send and SQLite refuses, and nothing more:
 /// U+3000 spaces, N'...' literals, + joining strings, COLLATE of a SQL Server collation,
 /// database..table names, and ORDER BY names that SQL Server binds to the select list. Splits a batch into statements.
+/// A created nvarchar(n) column gets a CHECK of its length, which SQLite does not keep by itself.
 /// </summary>
 static class TSql
 {
@@ -41,6 +42,10 @@ static class TSql
                 tokens[tokens.IndexOf(collation)] = new Token(Kind.Word, collation.Text.Contains("_CI", StringComparison.OrdinalIgnoreCase) ? "NOCASE" : "BINARY");
         }
         if (words.Count > 1 && Is(words[0], "SELECT") && OrdersBy(tokens)) NameSelectList(tokens);
+        if (Is(words[0], "CREATE"))
+            for (var i = 0; i + 3 < tokens.Count; i++)
+                if (Is(tokens[i], "nvarchar") && tokens[i + 1].Text == "(" && int.TryParse(tokens[i + 2].Text, out var n) && tokens[i + 3].Text == ")")
+                    tokens[i + 3] = new Token(Kind.Punct, $") CHECK (length({Near(tokens, i, -1).Text}) <= {n})");
         statements.Add(string.Concat(tokens.Select(t => t.Text)).Trim());
     }
 

@@ -7,7 +7,7 @@ namespace SqlServer;
 /// <summary>Reads the client's TDS messages and writes the server's token stream (MS-TDS).</summary>
 sealed class Tds(NetworkStream stream)
 {
-    public const byte SqlBatch = 0x01, Rpc = 0x03, Reply = 0x04, Attention = 0x06, Login7 = 0x10, PreLogin = 0x12;
+    public const byte SqlBatch = 0x01, Rpc = 0x03, Reply = 0x04, Attention = 0x06, TransactionManager = 0x0E, Login7 = 0x10, PreLogin = 0x12;
     const int PacketSize = 4096;
     readonly MemoryStream tokens = new();
     byte packetId;
@@ -80,6 +80,18 @@ sealed class Tds(NetworkStream stream)
         Byte(type);
         BVarChar(newValue);
         BVarChar(oldValue);
+    }
+
+    /// <summary>A transaction's ENVCHANGE (8 begin, 9 commit, 10 rollback): B_VARBYTE values.</summary>
+    public void EnvChange(int type, byte[] newValue, byte[] oldValue)
+    {
+        Byte(0xE3);
+        UShort(3 + newValue.Length + oldValue.Length);
+        Byte(type);
+        Byte(newValue.Length);
+        Bytes(newValue);
+        Byte(oldValue.Length);
+        Bytes(oldValue);
     }
 
     /// <summary>The collation of the server's text: Japanese, case-insensitive (LCID 0x411, IgnoreCase).</summary>

@@ -7,7 +7,7 @@ namespace CsTests
     {
         static string[] preview;
 
-        static void Import(string lines, bool register)
+        static void Import(string lines, bool register, string stored = null)
         {
             Setup.Department("A6", "住所入力学科");
             Db.Run(typeof(学生管理.Form1), f =>
@@ -16,6 +16,7 @@ namespace CsTests
                 Setup.EnterStudent(f, "T06002", "2", "2026", "住所入二", "ジュウショ", "2008年05月01日", "住所入力学科", "1", "1組", "女");
             });
             Db.Query("DELETE FROM m_add WHERE gakuid LIKE 'T06%'");
+            if (stored != null) Db.Query(stored);
             var file = Path.GetTempFileName();
             File.WriteAllText(file, lines);
             Ui.Files.Enqueue(file);
@@ -50,6 +51,17 @@ namespace CsTests
                 "T06001|1|保護者一|300-0003|茨城県|水戸市|1-2-3|029-000-0001|090-0000-0001|p1@example.jp",
                 "T06002|1|保護者二|500-0005|岐阜県|岐阜市||058-000-0002||",
             }, Db.Rows("SELECT gakuid, add_id, atesaki, zip, add1, add2, add3, tel1, tel2, mailadd FROM m_add WHERE gakuid LIKE 'T06%' ORDER BY 1"));
+        }
+
+        [Fact]
+        public void KeepsTheStoredAddressOfARowThatFails()
+        {
+            // The insert of row 1 fails after its delete: the 宛先 is longer than its column.
+            Import(Header + "T06001,住所入一,保護者一保護者一保護者一保護者一保護者一,300-0003,茨城県,,,,,\r\n" +
+                   "T06002,住所入二,保護者二,500-0005,岐阜県,,,,,\r\n", true,
+                   "INSERT INTO m_add (gakuid, add_id, atesaki) VALUES ('T06001', 1, '元の宛先')");
+            Assert.StartsWith("次のエラーが発生したため登録できません。1行目", Assert.Single(Ui.Messages));
+            Assert.Equal(new[] { "T06001|元の宛先", "T06002|保護者二" }, Db.Rows("SELECT gakuid, atesaki FROM m_add WHERE gakuid LIKE 'T06%' ORDER BY 1"));
         }
 
         [Fact]

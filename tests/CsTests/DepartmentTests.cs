@@ -51,12 +51,15 @@ namespace CsTests
             Run(f =>
             {
                 Register(f, "G4", "消える学科");
+                Register(f, "G5", "残る学科");
                 Ui.Choose(f, "ListBox1", "G4  消える学科");
+                Ui.Type(f, "TextBox1", "G5");
                 Ui.Click(f, "Button2");
                 listed = Ui.Items(f, "ListBox1");
             });
             Assert.DoesNotContain("G4  消える学科", listed);
             Assert.Empty(Db.Rows("SELECT * FROM m_gakka WHERE gakkaid = 'G4'"));
+            Assert.Equal(new[] { "G5|残る学科" }, Db.Rows("SELECT * FROM m_gakka WHERE gakkaid = 'G5'"));
         }
     }
 }

@@ -10,12 +10,12 @@ Public Class AddressAndScoreFileTests
                                           Setup.EnterStudent(f, "T28002", "2", "2026", "住所二郎", "ジュウショ", "2008年05月01日", "住所出力学科", "1", "1組", "男")
                                       End Sub)
         Db.Query("DELETE FROM m_add WHERE gakuid LIKE 'T28%'")
-        Db.Query("INSERT INTO m_add VALUES ('T28001', 0, '住所一郎', '100-0001', '東京都', '千代田区', '1-1', '03-0000-0001', '', 'ichiro@example.jp'), " &
+        Db.Query("INSERT INTO m_add VALUES ('T28001', 0, '住所一郎', '100-0001', '東京都', '千代田区', '1-1, 2F', '03-0000-0001', '', 'ichiro@example.jp'), " &
                  "('T28002', 1, '住所保護者', '200-0002', '神奈川県', '', '', '', '', '')")
     End Sub
 
     Private Shared ReadOnly Addresses As String() = {
-        "2026|住所出力学科||1|1組|1|T28001|住所一郎|ｼﾞｭｳｼｮ|住所一郎|100-0001|東京都|千代田区|1-1|03-0000-0001||ichiro@example.jp",
+        "2026|住所出力学科||1|1組|1|T28001|住所一郎|ｼﾞｭｳｼｮ|住所一郎|100-0001|東京都|千代田区|1-1, 2F|03-0000-0001||ichiro@example.jp",
         "2026|住所出力学科||1|1組|2|T28002|住所二郎|ｼﾞｭｳｼｮ||||||||"}
 
     Private Shared Sub SearchAddresses(f As Form)
@@ -47,7 +47,7 @@ Public Class AddressAndScoreFileTests
                                                 End Sub)
         Assert.Equal({"ファイルを出力しました。"}, Ui.Messages)
         Assert.Equal({"入学年度,学科,コース・専攻,学年,クラス,No,学生番号,学生氏名,カナ氏名,宛先,郵便番号,住所１,住所２,住所３,電話番号１,電話番号２,メールアドレス"}.
-                     Concat(Addresses.Select(Function(r) r.Replace("|", ","))), IO.File.ReadAllLines(file))
+                     Concat(Addresses.Select(Function(r) r.Replace("1-1, 2F", """1-1, 2F""").Replace("|", ","))), IO.File.ReadAllLines(file))
     End Sub
 
     ''' <summary>Two students of pattern 01, whose only subject is FA001; one has a score.</summary>

@@ -99,19 +99,24 @@ Public Class CertificateTests
     <MemberData(NameOf(Programs), DisableDiscoveryEnumeration:=True)>
     Public Sub ReprintsAndDeletesAHistoryRow(program As Type, id As Integer, title As String, student As String)
         Students()
-        Db.Query($"INSERT INTO m_syoumei_ri VALUES ({id}, 41, '1', '2026年04月01日', '{student}'), ({id}, 42, '1', '2026年05月01日', '{student}')")
+        Db.Query($"INSERT INTO m_syoumei_ri VALUES ({id}, 41, '1', '2026年04月01日', '{student}'), ({id}, 42, '1', '2026年05月01日', '{student}'), ({id}, 41, '2', '2025年04月01日', 'T09099')")
+        Db.Query($"INSERT INTO m_syoumei VALUES ({id}, '発行高等学校', '校長', '署名花子', '第', '1')")
         Dim reprinted As String = Nothing
         Db.Run(program, Sub(f)
                             Search(f, student)
                             Ui.Choose(f, "ListView1", "42")
                             reprinted = Ui.Printed(Sub() Ui.Click(f, "Button3"))
+                            ' A blank issue after the reprint: logged with today's date, not the reprinted one.
+                            Ui.Get(Of CheckBox)(f, "CheckBox1").Checked = True
+                            Ui.Click(f, "Button2")
                             Ui.Choose(f, "ListView1", "41")
                             Ui.Click(f, "Button4")
                         End Sub)
-        Assert.Equal({"証明書が再発行されました。", "履歴を削除しますか？"}, Ui.Messages)
+        Assert.Equal({"証明書が再発行されました。", "証明書が発行されました。", "履歴を削除しますか？"}, Ui.Messages)
         Assert.Contains("４２号", String.Concat(Ui.Pages(reprinted)))
         Assert.Contains("令和8年05月01日", String.Concat(Ui.Pages(reprinted)))
-        Assert.Equal({"42"}, Db.Rows("SELECT syoumeino FROM m_syoumei_ri"))
+        Assert.Equal({"41|2025年04月01日|T09099", "42|2026年05月01日|" & student, "43|" & DateTime.Today.ToString("yyyy年MM月dd日") & "|" & student},
+                     Db.Rows("SELECT syoumeino, syoumeidate, gakuid FROM m_syoumei_ri ORDER BY 1"))
     End Sub
 
     <Fact>

@@ -76,7 +76,7 @@ Public Class GradeCertificateTests
     <Fact>
     Public Sub PicksAGraduateThenReprintsAndDeletesItsHistory()
         Student()
-        Db.Query("INSERT INTO m_syoumei_ri VALUES (3, 51, '3', '2026年04月01日', 'T07001'), (3, 52, '3', '2026年04月02日', 'T07001')")
+        Db.Query("INSERT INTO m_syoumei_ri VALUES (3, 51, '3', '2026年04月01日', 'T07001'), (3, 52, '3', '2026年04月02日', 'T07001'), (3, 51, '2', '2025年04月01日', 'T07099')")
         Ui.OnDialog = Sub(dialog)
                           Ui.Type(dialog, "TextBox2", "セイショウ")
                           Ui.Click(dialog, "Button3")
@@ -91,6 +91,9 @@ Public Class GradeCertificateTests
                                                    Ui.Click(f, "Button1")
                                                    Ui.Choose(f, "ListView1", "52")
                                                    reprinted = Ui.Printed(Sub() Ui.Click(f, "Button3"))
+                                                   ' A blank issue after the reprint: logged with today's date.
+                                                   Ui.Get(Of CheckBox)(f, "CheckBox1").Checked = True
+                                                   Ui.Click(f, "Button2")
                                                    Ui.Choose(f, "ListView1", "51")
                                                    Ui.Click(f, "Button4")
                                                End Sub)
@@ -98,9 +101,29 @@ Public Class GradeCertificateTests
             Ui.OnDialog = Nothing
         End Try
         Assert.Equal("T07001", picked)
-        Assert.Equal({"証明書が再発行されました。", "履歴を削除しますか？"}, Ui.Messages)
+        Assert.Equal({"証明書が再発行されました。", "証明書が発行されました。", "履歴を削除しますか？"}, Ui.Messages)
         Assert.Contains("５２号", String.Concat(Ui.Pages(reprinted)))
-        Assert.Equal({"52"}, Db.Rows("SELECT syoumeino FROM m_syoumei_ri"))
+        Assert.Equal({"51|2025年04月01日|T07099", "52|2026年04月02日|T07001", "53|" & DateTime.Today.ToString("yyyy年MM月dd日") & "|T07001"},
+                     Db.Rows("SELECT syoumeino, syoumeidate, gakuid FROM m_syoumei_ri ORDER BY 1"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsAnEmptyThresholdAndKeepsWorking()
+        Student()
+        Dim issuing, issuingAgain As Boolean
+        Db.Run(GetType(成績証明書発行.Form1), Sub(f)
+                                               Ui.Type(f, "TextBox23", "")
+                                               Search(f)
+                                               issuing = Ui.Get(Of Button)(f, "Button2").Enabled
+                                               Ui.Type(f, "TextBox23", "80")
+                                               Search(f)
+                                               issuingAgain = Ui.Get(Of Button)(f, "Button2").Enabled
+                                           End Sub)
+        File.Delete(Thresholds)
+        Assert.False(issuing)
+        Assert.True(issuingAgain)
+        Assert.Single(Ui.Messages)
+        Assert.StartsWith("次のエラーが発生したため入力できません。", Ui.Messages(0))
     End Sub
 
 End Class

@@ -49,6 +49,28 @@ Public Class ListPrintTests
     End Sub
 
     <Fact>
+    Public Sub TurnsAddressPrintingOffWhenTheCourseChanges()
+        Setup.Department("W2", "一覧コース学科")
+        Db.Query("DELETE FROM m_course WHERE gakkaid = 'W2'")
+        Db.Query("DELETE FROM m_gakusei WHERE gakkaid = 'W2'")
+        Db.Query("INSERT INTO m_course VALUES ('W2', '01', '一覧コース1'), ('W2', '02', '一覧コース2')")
+        Db.Query("INSERT INTO m_gakusei (gakuid, nendo, gakkaid, courseid, gakunen, classid, syu_no, name) VALUES ('T32001', 2026, 'W2', '01', 1, '01', 1, 'コース生')")
+        Dim loaded, afterCourse As Boolean
+        Db.Run(GetType(学生住所一覧印刷.Form1), Sub(f)
+                                                Ui.Choose(f, "ComboBox3", "一覧コース学科")
+                                                Ui.Choose(f, "ComboBox10", "一覧コース1")
+                                                Ui.Choose(f, "ComboBox4", "1")
+                                                Ui.Choose(f, "ComboBox5", "1組")
+                                                Ui.Choose(f, "ComboBox1", "学生住所")
+                                                loaded = Ui.Get(Of Button)(f, "Button1").Enabled
+                                                Ui.Choose(f, "ComboBox10", "一覧コース2")
+                                                afterCourse = Ui.Get(Of Button)(f, "Button1").Enabled
+                                            End Sub)
+        Assert.True(loaded)
+        Assert.False(afterCourse)
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheClassList90StudentsAPage()
         Students()
         Dim printed As String = Nothing

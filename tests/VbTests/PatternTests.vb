@@ -69,7 +69,10 @@ Public Class PatternTests
     <Fact>
     Public Sub CopiesAnotherPatternAndRegistersItUnderTheChosenOne()
         Subjects()
+        Dim copyWithoutPattern As Boolean
         Run(Sub(f)
+                Ui.Choose(f, "ComboBox4", "履修パターン2")
+                copyWithoutPattern = Ui.Get(Of Button)(f, "Button5").Enabled
                 Ui.Choose(f, "ComboBox1", "履修パターン1")
                 Add(f, "PA002", "数学")
                 Add(f, "PA003", "理科")
@@ -79,6 +82,7 @@ Public Class PatternTests
                 Ui.Click(f, "Button5")
                 Ui.Click(f, "Button1")
             End Sub)
+        Assert.False(copyWithoutPattern)
         Assert.Equal({"PA002|1|必", "PA003|1|必"}, Db.Rows("SELECT kamokuid, r_gakunen, r_kubun FROM t_risyuu WHERE risyu_p_id = '02' ORDER BY 1"))
     End Sub
 

@@ -39,6 +39,25 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ReportsAnEmptyThresholdAndKeepsWorking()
+        Students()
+        Dim printable, printableAgain As Boolean
+        Db.Run(GetType(成績表印刷.Form1), Sub(f)
+                                           ChooseClass(f)
+                                           Ui.Type(f, "TextBox1", "")
+                                           Ui.Choose(f, "ListView2", "1")
+                                           printable = Ui.Get(Of Button)(f, "Button1").Enabled
+                                           Ui.Type(f, "TextBox1", "80")
+                                           Ui.Choose(f, "ListView2", "2")
+                                           printableAgain = Ui.Get(Of Button)(f, "Button1").Enabled
+                                       End Sub)
+        File.Delete(Thresholds)
+        Assert.False(printable)
+        Assert.True(printableAgain)
+        Assert.StartsWith("次のエラーが発生したため入力できません。", Assert.Single(Ui.Messages))
+    End Sub
+
+    <Fact>
     Public Sub PrintsOneStudentsScoresRatedByTheThresholds()
         Students()
         Dim printed As String = Nothing

@@ -106,6 +106,69 @@ Public Class ScoreTests
         Assert.Equal({"T08001|RA001|必|1|70", "T08002|RA001|必|1|65", "T08002|RA002|選|1|-1"}, Scores())
     End Sub
 
+    <Fact>
+    Public Sub KeepsTheStoredScoreOfATypedScoreThatIsNoNumber()
+        Students()
+        Dim saved As New List(Of String)
+        Db.Run(GetType(成績管理_科目別_.Form1), Sub(f)
+                                                BySubject(f)
+                                                Score(f, "1", "-")
+                                                Score(f, "2", "55")
+                                                Ui.Click(f, "Button1")
+                                            End Sub)
+        saved.AddRange(Ui.Messages)
+        Db.Run(GetType(成績管理_学生別_.Form1), Sub(f)
+                                                ByStudent(f, "T08001")
+                                                Score(f, "RA001", "7-0")
+                                                Ui.Click(f, "Button1")
+                                            End Sub)
+        saved.AddRange(Ui.Messages)
+        Db.Run(GetType(成績管理_卒業生_.Form1), Sub(f)
+                                                Graduate(f)
+                                                Score(f, "RA001", "60")
+                                                Score(f, "RA002", "-")
+                                                Ui.Click(f, "Button1")
+                                            End Sub)
+        saved.AddRange(Ui.Messages)
+        Assert.Equal({"登録しました。", "登録しました。", "登録しました。"}, saved)
+        Assert.Equal({"T08001|RA001|必|1|70", "T08002|RA001|必|1|55", "T08003|RA001|必|1|60"}, Scores())
+    End Sub
+
+    <Fact>
+    Public Sub TurnsSavingOffWhenTheStudentIsDeselected()
+        Students()
+        Dim studentSaving, graduateSaving As Boolean
+        Db.Run(GetType(成績管理_学生別_.Form1), Sub(f)
+                                                ByStudent(f, "T08001")
+                                                Ui.Choose(f, "ListView2", "")
+                                                studentSaving = Ui.Get(Of Button)(f, "Button1").Enabled
+                                            End Sub)
+        Db.Run(GetType(成績管理_卒業生_.Form1), Sub(f)
+                                                Graduate(f)
+                                                Ui.Choose(f, "ListView2", "")
+                                                graduateSaving = Ui.Get(Of Button)(f, "Button1").Enabled
+                                            End Sub)
+        Assert.False(studentSaving)
+        Assert.False(graduateSaving)
+    End Sub
+
+    <Fact>
+    Public Sub SearchesGraduatesOnlyWithACourse()
+        Students()
+        Dim graduates As String() = Nothing
+        Db.Query("INSERT INTO m_course VALUES ('R1', '01', '成績コース')")
+        Try
+            Db.Run(GetType(成績管理_卒業生_.Form1), Sub(f)
+                                                    Ui.Choose(f, "ComboBox3", "成績学科")
+                                                    Ui.Click(f, "Button2")
+                                                    graduates = Ui.Items(f, "ListView2")
+                                                End Sub)
+        Finally
+            Db.Query("DELETE FROM m_course WHERE gakkaid = 'R1'")
+        End Try
+        Assert.Empty(graduates)
+    End Sub
+
     Private Shared Sub Graduate(f As Form)
         Ui.Choose(f, "ComboBox3", "成績学科")
         Ui.Type(f, "TextBox2", "ソツ")

@@ -34,12 +34,19 @@ Public Class StudentTests
     <Fact>
     Public Sub RefusesAStudentWithoutItsRequiredFields()
         Setup.Department("S2", "学生学科2")
+        Db.Query("DELETE FROM m_course WHERE gakkaid = 'S2'")
+        Db.Query("INSERT INTO m_course VALUES ('S2', '01', '学生コース')")
         Run(Sub(f)
                 Setup.EnterStudent(f, "", "1", "2026", "名無", "ナナシ", "2008年04月02日", "学生学科2", "1", "1組", "男")
                 Setup.EnterStudent(f, "T27002", "", "2026", "名無", "ナナシ", "2008年04月02日", "学生学科2", "1", "1組", "男")
                 Setup.EnterStudent(f, "T27002", "1", "2026", "名無", "ナナシ", "", "学生学科2", "1", "1組", "男")
+                Setup.EnterStudent(f, "T27002", "1", "2026", "名無", "ナナシ", "2008年04月02日", "学生学科2", "1", "1組", "男")
+                Ui.Choose(f, "ComboBox11", "学生コース")
+                Ui.Get(Of ComboBox)(f, "ComboBox9").SelectedIndex = -1
+                Ui.Click(f, "Button1")
             End Sub)
-        Assert.Equal({"学生番号を入力してください。", "出席番号を入力してください。", "生年月日を入力してください。"}, Ui.Messages)
+        Assert.Equal({"学生番号を入力してください。", "出席番号を入力してください。", "生年月日を入力してください。",
+                      "コース・専攻を選択してください。", "在籍区分を選択してください。"}, Ui.Messages)
         Assert.Null(Student("T27002"))
     End Sub
 

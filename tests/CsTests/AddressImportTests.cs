@@ -60,8 +60,8 @@ namespace CsTests
             Import(Header + "T06001,住所入一,保護者一保護者一保護者一保護者一保護者一,300-0003,茨城県,,,,,\r\n" +
                    "T06002,住所入二,保護者二,500-0005,岐阜県,,,,,\r\n", true,
                    "INSERT INTO m_add (gakuid, add_id, atesaki) VALUES ('T06001', 1, '元の宛先')");
-            Assert.StartsWith("次のエラーが発生したため登録できません。1行目", Assert.Single(Ui.Messages));
             Assert.Equal(new[] { "T06001|元の宛先", "T06002|保護者二" }, Db.Rows("SELECT gakuid, atesaki FROM m_add WHERE gakuid LIKE 'T06%' ORDER BY 1"));
+            Assert.StartsWith("次のエラーが発生したため登録できません。1行目", Assert.Single(Ui.Messages));
         }
 
         [Fact]

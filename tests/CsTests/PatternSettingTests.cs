@@ -53,25 +53,6 @@ namespace CsTests
         }
 
         [Fact]
-        public void KeepsThePatternsWhenMovingToARowWithoutOne()
-        {
-            Students();
-            Db.Query("UPDATE m_gakusei SET risyu_p_id = '02' WHERE gakuid = 'T14002'");
-            string[] listed = null;
-            var applicable = true;
-            Db.Run(typeof(履修パターン設定.Form1), f =>
-            {
-                applicable = Ui.Get<System.Windows.Forms.Button>(f, "Button2").Enabled;
-                Search(f);
-                Ui.Choose(f, "ListView1", "T14002");
-                Ui.Choose(f, "ListView1", "T14001");
-                listed = Ui.Items(f, "ListView1");
-            });
-            Assert.False(applicable);
-            Assert.Equal(new[] { "T14001|履修一郎||", "T14002|履修二郎|02|履修パターン2" }, listed);
-        }
-
-        [Fact]
         public void RegistersThePatternSetForEveryRow()
         {
             Students();

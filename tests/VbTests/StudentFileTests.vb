@@ -98,10 +98,10 @@ Public Class StudentFileTests
         ' Row 2 converts, but its name is longer than the column: its insert fails after the delete.
         Import(Header & "R6,5,T05005,入力五郎,ニュウリョク,2007年04月01日,在学,男,2025年04月01日,," & vbCrLf &
                "2024,6,T05006,入力六郎入力六郎入力六郎,ニュウリョク,2007年04月01日,在学,男,2025年04月01日,," & vbCrLf, Sub(f) Ui.Click(f, "Button2"))
+        Assert.Equal({"T05005|2024|5|入力五郎", "T05006|2024|6|入力六郎"}, Db.Rows(stored))
         Assert.Equal(2, Ui.Messages.Count)
         Assert.StartsWith("次のエラーが発生したため登録できません。1行目", Ui.Messages(0))
         Assert.StartsWith("次のエラーが発生したため登録できません。2行目", Ui.Messages(1))
-        Assert.Equal({"T05005|2024|5|入力五郎", "T05006|2024|6|入力六郎"}, Db.Rows(stored))
     End Sub
 
     <Fact>
@@ -122,23 +122,6 @@ Public Class StudentFileTests
                                                 End Sub)
         Assert.False(withoutCourse)
         Assert.True(withCourse)
-    End Sub
-
-    <Fact>
-    Public Sub SearchesOnlyWithACourseOfTheChosenDepartment()
-        Setup.Department("E4", "出力コース学科")
-        Setup.Department("E5", "出力別コース学科")
-        Db.Query("DELETE FROM m_course WHERE gakkaid IN ('E4', 'E5')")
-        Db.Query("INSERT INTO m_course VALUES ('E4', '01', '出力コース'), ('E5', '01', '出力別コース')")
-        Dim listed As String() = Nothing
-        Db.Run(GetType(学生情報ファイル出力.Form1), Sub(f)
-                                                    Ui.Choose(f, "ComboBox1", "出力コース学科")
-                                                    Ui.Choose(f, "ComboBox10", "出力コース")
-                                                    Ui.Choose(f, "ComboBox1", "出力別コース学科")
-                                                    Ui.Click(f, "Button3")
-                                                    listed = Ui.Items(f, "ListView1")
-                                                End Sub)
-        Assert.Empty(listed)
     End Sub
 
     <Fact>

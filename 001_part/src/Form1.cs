@@ -96,7 +96,7 @@ namespace 年次処理
                 // OpenSubKey returns null when the key is missing; the resulting exception lands
                 // in the catch below, which disables every button.
                 var regkey = Registry.CurrentUser.OpenSubKey(@"software\jalmetra\学生管理システム");
-                    // レジストリから接続文字列を作成
+                // レジストリから接続文字列を作成
                 Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
                 Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
                 // The stored connection string carries a placeholder that is swapped for the
@@ -122,8 +122,6 @@ namespace 年次処理
 
         private void Button1_Click(object sender, System.EventArgs e)
         {
-
-
             var result = MessageBox.Show("年次処理（学年加算）をします。よろしいですか？", "年次処理", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question);
             // Both No and Cancel leave the data untouched; only Yes proceeds.
             if (result != DialogResult.Yes)
@@ -141,8 +139,8 @@ namespace 年次処理
                 MessageBox.Show("変更しました。", "年次処理（学年加算）");
             }
             catch (Exception ex)
-                    // エラーの処理
             {
+                // エラーの処理
                 MessageBox.Show("次のエラーが発生したため変更できません。\r\n" + ex.Message, "年次処理（学年加算）");
             }
             cmd_update.Dispose();
@@ -166,8 +164,8 @@ namespace 年次処理
                 MessageBox.Show("変更しました。", "年次処理（学年減算）");
             }
             catch (Exception ex)
-                    // エラーの処理
             {
+                // エラーの処理
                 MessageBox.Show("次のエラーが発生したため変更できません。\r\n" + ex.Message, "年次処理（学年減算）");
             }
             cmd_update.Dispose();
@@ -191,8 +189,8 @@ namespace 年次処理
                 MessageBox.Show("クリアしました。", "年次処理（発行履歴クリア）");
             }
             catch (Exception ex)
-                    // エラーの処理
             {
+                // エラーの処理
                 MessageBox.Show("次のエラーが発生したためクリアできません。\r\n" + ex.Message, "年次処理（発行履歴クリア）");
             }
             cmd_delete.Dispose();
@@ -209,15 +207,15 @@ namespace 年次処理
             {
                 // The Click handler follows the field: it is detached from the old button and
                 // attached to the new one, so InitializeComponent's assignment wires the event.
-                System.EventHandler obj = Button1_Click;
+                System.EventHandler handler = Button1_Click;
                 if (_Button1 is not null)
                 {
-                    _Button1.Click -= obj;
+                    _Button1.Click -= handler;
                 }
                 _Button1 = value;
                 if (_Button1 is not null)
                 {
-                    _Button1.Click += obj;
+                    _Button1.Click += handler;
                 }
             }
         }
@@ -234,15 +232,15 @@ namespace 年次処理
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set
             {
-                System.EventHandler obj = Button2_Click;
+                System.EventHandler handler = Button2_Click;
                 if (_Button2 is not null)
                 {
-                    _Button2.Click -= obj;
+                    _Button2.Click -= handler;
                 }
                 _Button2 = value;
                 if (_Button2 is not null)
                 {
-                    _Button2.Click += obj;
+                    _Button2.Click += handler;
                 }
             }
         }
@@ -259,15 +257,15 @@ namespace 年次処理
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set
             {
-                System.EventHandler obj = Button3_Click;
+                System.EventHandler handler = Button3_Click;
                 if (_Button3 is not null)
                 {
-                    _Button3.Click -= obj;
+                    _Button3.Click -= handler;
                 }
                 _Button3 = value;
                 if (_Button3 is not null)
                 {
-                    _Button3.Click += obj;
+                    _Button3.Click += handler;
                 }
             }
         }

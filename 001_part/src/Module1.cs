@@ -21,7 +21,7 @@ namespace 年次処理
             rijndael.IV = iv;
 
             byte[] strBytes = Encoding.UTF8.GetBytes(sourceString);
-            System.Security.Cryptography.ICryptoTransform encryptor = rijndael.CreateEncryptor();
+            ICryptoTransform encryptor = rijndael.CreateEncryptor();
             // TransformFinalBlock applies the default padding, so a 5-byte input yields one
             // 16-byte block, 24 Base64 characters.
             byte[] encBytes = encryptor.TransformFinalBlock(strBytes, 0, strBytes.Length);
@@ -44,7 +44,7 @@ namespace 年次処理
             // Input must be valid Base64 of a whole number of cipher blocks; otherwise
             // FromBase64String or TransformFinalBlock throws.
             byte[] strBytes = System.Convert.FromBase64String(sourceString);
-            System.Security.Cryptography.ICryptoTransform decryptor = rijndael.CreateDecryptor();
+            ICryptoTransform decryptor = rijndael.CreateDecryptor();
             byte[] decBytes = decryptor.TransformFinalBlock(strBytes, 0, strBytes.Length);
             decryptor.Dispose();
             return Encoding.UTF8.GetString(decBytes);

@@ -1,7 +1,7 @@
 namespace 年次処理.My
 {
     // My.Application and My.Computer of VB's My template, which MyProject.Designer.cs and
-    // MyProject.2.Designer.cs hand out.
+    // MyProject.Computer.Designer.cs hand out.
     internal sealed partial class MyApplication : Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase
     {
     }

@@ -30,8 +30,7 @@ Public Class Form1
     Private DB() As DBFild    'テーブルデータ
     Private DBcount As Integer
     ''' <summary>
-    ''' Used twice: as the printed-line limit before a page break, and as the width of the two
-    ''' phone-number columns.
+    ''' The printed-line limit before a page break.
     ''' </summary>
     Private Const DB_LINE As Integer = 100
 
@@ -468,8 +467,8 @@ Public Class Form1
 
         syo_f = pageleft
         syo_g = syo_f + 135
-        syo_i = syo_g + DB_LINE
-        text_f = syo_i + DB_LINE
+        syo_i = syo_g + 100
+        text_f = syo_i + 100
         text_g = text_f + 415
 
         ' Top rule of the header block. Each block below draws only its bottom lines.

@@ -20,8 +20,8 @@ Public Class Form1
             ' A missing subkey leaves regkey as Nothing. The next line then throws, and the Catch
             ' below disables the buttons.
             Dim regkey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = DirectCast(regkey.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = regkey.GetValue("SQL_CN")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds the marker "[**********]" where the password
             ' goes. The value read from SQL_PASSWORD passes through DC_password before it is
             ' spliced in.
@@ -478,7 +478,6 @@ Public Class Form1
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Static x As Integer = 0                                 '変数の定義と値の代入
         Dim Font1 As New System.Drawing.Font("ＭＳ 明朝", 20)
         Dim Font2 As New System.Drawing.Font("ＭＳ 明朝", 10)
         Dim no As String
@@ -522,7 +521,6 @@ Public Class Form1
 
         'プリント終了
         e.HasMorePages = False
-        x = 0
 
     End Sub
 #End Region

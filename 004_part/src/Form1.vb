@@ -13,8 +13,8 @@ Public Class Form1
             ' then reports it and disables export, while the column setup after End Try still
             ' runs.
             reg = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = CType(reg.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(CType(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = reg.GetValue("SQL_CN")
+            DB_Password = DC_password(reg.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The registry connection string holds the literal placeholder [**********], and the
             ' decoded password is put in its place, so the placeholder text must match exactly.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -105,7 +105,7 @@ Public Class Form1
         Dim sql As String
         Dim Rd As SqlDataReader
         Dim gakkaid As String
-        Dim coureid As String
+        Dim courseid As String
         Dim i As Integer
         '学部学科必須、専攻・コース必須
         If ComboBox1.Text = "" Or ComboBox10.SelectedIndex = -1 Then
@@ -116,10 +116,10 @@ Public Class Form1
         gakkaid = String.Empty
         gakkaid = CType(ComboBox1.SelectedItem, ComboItem).ItemCode
         '専攻・コース
-        coureid = String.Empty
+        courseid = String.Empty
         ' Button3 is enabled only from ComboBox10's change handler, which also runs when a new
         ' department clears the courses, so the check above stops a search without a course.
-        coureid = CType(ComboBox10.SelectedItem, ComboItem).ItemCode
+        courseid = CType(ComboBox10.SelectedItem, ComboItem).ItemCode
 
         ListView1.Items.Clear()
 
@@ -143,7 +143,7 @@ Public Class Form1
                 " WHERE m_gakusei.gakkaid = @gakkaid AND  " & _
                 " m_gakusei.courseid = @courseid"
         Cmd.Parameters.AddWithValue("@gakkaid", gakkaid)
-        Cmd.Parameters.AddWithValue("@courseid", coureid)
+        Cmd.Parameters.AddWithValue("@courseid", courseid)
 
         '性別
         If ComboBox8.Text <> "" Then
@@ -282,31 +282,31 @@ Public Class Form1
             Exit Sub
         End If
         ' Default name example: department A, grade 2, no class gives 学生情報_A_2年_全クラス.
-        Dim ou As String = "学生情報_" & ComboBox1.Text
+        Dim fileName As String = "学生情報_" & ComboBox1.Text
 
         If ComboBox10.Text <> "" Then
-            ou += "_" & ComboBox10.Text
+            fileName += "_" & ComboBox10.Text
         End If
 
         If TabControl1.SelectedIndex = 0 Then
             If ComboBox2.Text = "" Then
-                ou += "_全学年"
+                fileName += "_全学年"
             Else
-                ou += "_" & ComboBox2.Text & "年"
+                fileName += "_" & ComboBox2.Text & "年"
             End If
             If ComboBox3.Text = "" Then
-                ou += "_全クラス"
+                fileName += "_全クラス"
             Else
-                ou += "_" & ComboBox3.Text
+                fileName += "_" & ComboBox3.Text
             End If
         Else
 
-            ou += "_卒業生"
+            fileName += "_卒業生"
         End If
-        SaveFileDialog1.FileName = ou
+        SaveFileDialog1.FileName = fileName
         Dim kekka As DialogResult
         kekka = SaveFileDialog1.ShowDialog()
-        ou = SaveFileDialog1.FileName
+        fileName = SaveFileDialog1.FileName
         If kekka = Windows.Forms.DialogResult.OK Then
             'ファイル出力
             Dim sw As StreamWriter = Nothing
@@ -314,7 +314,7 @@ Public Class Form1
             Try
                 ' False overwrites an existing file. Encoding.Default is the system ANSI code
                 ' page.
-                sw = New StreamWriter(ou, False, System.Text.Encoding.Default)
+                sw = New StreamWriter(fileName, False, System.Text.Encoding.Default)
                 '在学テーブル
                 If CheckBox1.Checked = True Then
                     ' The header order must match the ListView columns set up at load and the

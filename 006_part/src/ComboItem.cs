@@ -1,6 +1,3 @@
-using System.Data.SqlClient;
-using Microsoft.VisualBasic.CompilerServices;
-
 namespace 学生住所ファイル入力
 {
     /// <summary>

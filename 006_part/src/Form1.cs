@@ -26,18 +26,15 @@ namespace 学生住所ファイル入力
 			// 情報を読み取って接続文字列を作成
 			try
 			{
-				string SC;
-				RegistryKey rK;
-				rK = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
-				SC = (string)rK.GetValue("SQL_CN");
-				Module1.DB_Cnnect = SC;
+				RegistryKey regkey;
+				regkey = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
+				Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
 				// パスワードは暗号化されているので復号化して接続文字列に挿入する
-				SC = (string)rK.GetValue("SQL_PASSWORD");
-				Module1.DB_Password = Module1.DC_password(SC, "a1b2c3d4e5f6g7");
+				Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
 				// The decrypted password takes the place of the marker inside the stored
 				// connection string, so the registry value must contain that exact marker.
 				Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);
-				rK.Close();
+				regkey.Close();
 
 				Module1.Cn.ConnectionString = Module1.DB_Cnnect;
 				Module1.Cn.Open();
@@ -92,7 +89,7 @@ namespace 学生住所ファイル入力
 
 		private void Button1_Click(object sender, EventArgs e)
 		{
-			int I = 0;
+			int i = 0;
 			DialogResult result;
 			string fileName;
 
@@ -125,17 +122,17 @@ namespace 学生住所ファイル入力
 						// quoted commas are not handled, so a comma inside a field shifts the
 						// columns.
 						string[] line = sr.ReadLine().Split(',');
-						ListView1.Items.Add(line[0], I);
-						ListView1.Items[I].SubItems.Add(line[1]);
-						ListView1.Items[I].SubItems.Add(line[2]);
-						ListView1.Items[I].SubItems.Add(line[3]);
-						ListView1.Items[I].SubItems.Add(line[4]);
-						ListView1.Items[I].SubItems.Add(line[5]);
-						ListView1.Items[I].SubItems.Add(line[6]);
-						ListView1.Items[I].SubItems.Add(line[7]);
-						ListView1.Items[I].SubItems.Add(line[8]);
-						ListView1.Items[I].SubItems.Add(line[9]);
-						I += 1;
+						ListView1.Items.Add(line[0], i);
+						ListView1.Items[i].SubItems.Add(line[1]);
+						ListView1.Items[i].SubItems.Add(line[2]);
+						ListView1.Items[i].SubItems.Add(line[3]);
+						ListView1.Items[i].SubItems.Add(line[4]);
+						ListView1.Items[i].SubItems.Add(line[5]);
+						ListView1.Items[i].SubItems.Add(line[6]);
+						ListView1.Items[i].SubItems.Add(line[7]);
+						ListView1.Items[i].SubItems.Add(line[8]);
+						ListView1.Items[i].SubItems.Add(line[9]);
+						i += 1;
 					}
 
 					Button2.Enabled = true;
@@ -143,7 +140,7 @@ namespace 学生住所ファイル入力
 				}
 				catch(Exception ex)
 				{
-					MessageBox.Show("次のエラーが発生したため入力できません。" + (I + 1) + "行目" + "\r\n" + ex.Message, "ファイル入力");
+					MessageBox.Show("次のエラーが発生したため入力できません。" + (i + 1) + "行目" + "\r\n" + ex.Message, "ファイル入力");
 					Button2.Enabled = false;
 				}
 				finally
@@ -162,7 +159,7 @@ namespace 学生住所ファイル入力
 
 		private void Button2_Click(object sender, EventArgs e)
 		{
-			int I;
+			int i;
 			string addid = string.Empty;
 			addid = ((ComboItem)ComboBox1.SelectedItem).ItemCode;
 
@@ -170,7 +167,7 @@ namespace 学生住所ファイル入力
 			SqlDataReader DR;
 			bool failed = false;
 
-			for (I = 0; I <= ListView1.Items.Count - 1; I++)
+			for (i = 0; i <= ListView1.Items.Count - 1; i++)
 			{
 				// The delete and the insert of a row stand or fall together, so a row that fails
 				// keeps the stored address.
@@ -181,7 +178,7 @@ namespace 学生住所ファイル入力
 					// Parameters are cleared on every row, because the insert adds eight more to
 					// the same command.
 					command.Parameters.Clear();
-					command.Parameters.AddWithValue("@gakuid", ListView1.Items[I].SubItems[0].Text);
+					command.Parameters.AddWithValue("@gakuid", ListView1.Items[i].SubItems[0].Text);
 					command.Parameters.AddWithValue("@add_id", addid);
 
                     // 既存データを削除
@@ -204,14 +201,14 @@ namespace 学生住所ファイル入力
 					{
 						DR.Close();
 						// 追加
-						command.Parameters.AddWithValue("@atesaki", ListView1.Items[I].SubItems[2].Text);
-						command.Parameters.AddWithValue("@zip", ListView1.Items[I].SubItems[3].Text);
-						command.Parameters.AddWithValue("@add1", ListView1.Items[I].SubItems[4].Text);
-						command.Parameters.AddWithValue("@add2", ListView1.Items[I].SubItems[5].Text);
-						command.Parameters.AddWithValue("@add3", ListView1.Items[I].SubItems[6].Text);
-						command.Parameters.AddWithValue("@tel1", ListView1.Items[I].SubItems[7].Text);
-						command.Parameters.AddWithValue("@tel2", ListView1.Items[I].SubItems[8].Text);
-						command.Parameters.AddWithValue("@mailadd", ListView1.Items[I].SubItems[9].Text);
+						command.Parameters.AddWithValue("@atesaki", ListView1.Items[i].SubItems[2].Text);
+						command.Parameters.AddWithValue("@zip", ListView1.Items[i].SubItems[3].Text);
+						command.Parameters.AddWithValue("@add1", ListView1.Items[i].SubItems[4].Text);
+						command.Parameters.AddWithValue("@add2", ListView1.Items[i].SubItems[5].Text);
+						command.Parameters.AddWithValue("@add3", ListView1.Items[i].SubItems[6].Text);
+						command.Parameters.AddWithValue("@tel1", ListView1.Items[i].SubItems[7].Text);
+						command.Parameters.AddWithValue("@tel2", ListView1.Items[i].SubItems[8].Text);
+						command.Parameters.AddWithValue("@mailadd", ListView1.Items[i].SubItems[9].Text);
 						command.CommandText = "INSERT INTO m_add (gakuid,atesaki,zip,add1,add2,add3,tel1,tel2,mailadd,add_id ) "
 							+ "VALUES ( @gakuid, @atesaki, @zip, @add1, @add2, @add3, @tel1, @tel2, @mailadd, @add_id)";
 
@@ -227,7 +224,7 @@ namespace 学生住所ファイル入力
 					// the next row, so earlier rows stay saved.
 					transaction.Rollback();
 					failed = true;
-					MessageBox.Show("次のエラーが発生したため登録できません。" + (I + 1) + "行目" + "\r\n" + ex.Message, "登録");
+					MessageBox.Show("次のエラーが発生したため登録できません。" + (i + 1) + "行目" + "\r\n" + ex.Message, "登録");
 				}
 			}
 

@@ -259,7 +259,6 @@ Public Class Form1
             drT.Close()
 
             '成績データ取得（卒業検索用）****************************************************************************************************************
-            Dim gaiu As String = TextBox1.Text
             sqlCmd = Cn.CreateCommand()
             ' AND binds tighter than OR. Rows are therefore either required courses (必) for this
             ' student, or electives (選) that already have a score. Electives without a score are
@@ -277,7 +276,7 @@ Public Class Form1
                         & " OR (m_gakusei.gakuid = @gakuid AND m_seiseki.r_kubun = '選' AND m_seiseki.tensu IS NOT NULL )" _
                         & " ORDER BY kamokuid "
             sqlCmd.CommandText = sqlTmp
-            sqlCmd.Parameters.AddWithValue("@gakuid", gaiu)
+            sqlCmd.Parameters.AddWithValue("@gakuid", TextBox1.Text)
 
             Dim drS As SqlDataReader = sqlCmd.ExecuteReader
             sqlCmd.Dispose()
@@ -623,7 +622,7 @@ Public Class Form1
             ' the last one, no blank page follows.
             If i <> DBcount - 1 Then                               'まだ最後のデータではない
                 '改頁して印刷
-                If CrLR = 150 Then
+                If CrLR = DB_LINE * 2 Then
                     ev.HasMorePages = True
                     Font9M.Dispose()
                     Exit Sub

@@ -12,11 +12,11 @@ Public Class Form1
 
             ' If the registry key is absent, RK is Nothing and the next access throws. The Catch
             ' below reports this and leaves Button1 disabled.
-            DB_Cnnect = DirectCast(RK.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(RK.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = RK.GetValue("SQL_CN")
+            DB_Password = DC_password(RK.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder that is replaced by the value
             ' returned from DC_password.
-            DB_Cnnect = (DB_Cnnect.Replace("[**********]", DB_Password))
+            DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
             RK.Close()
 
             'SQL接続
@@ -105,7 +105,7 @@ Public Class Form1
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
 
         Dim ss_risyu As String = String.Empty
-        ss_risyu = (CType(ComboBox1.SelectedItem, ComboItem)).ItemCode
+        ss_risyu = CType(ComboBox1.SelectedItem, ComboItem).ItemCode
 
         ComboBox2.Items.Clear()
 
@@ -165,7 +165,7 @@ Public Class Form1
             Dim ss_gakka As String = String.Empty
             Dim SQLC As SqlCommand
             Dim DR As SqlDataReader
-            ss_gakka = (CType(ComboBox3.SelectedItem, ComboItem)).ItemCode
+            ss_gakka = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
             Dim i As Integer
             i = 0
 
@@ -230,12 +230,12 @@ Public Class Form1
             Dim i As Integer
 
 
-            ss_risyu = (CType(ComboBox1.SelectedItem, ComboItem)).ItemCode
-            ss_kamoku = (CType(ComboBox2.SelectedItem, ComboItem)).ItemCode
-            ss_gakka = (CType(ComboBox3.SelectedItem, ComboItem)).ItemCode
-            ss_course = (CType(ComboBox10.SelectedItem, ComboItem)).ItemCode
-            ss_year = (CType(ComboBox4.SelectedItem, ComboItem)).ItemCode
-            ss_class = (CType(ComboBox5.SelectedItem, ComboItem)).ItemCode
+            ss_risyu = CType(ComboBox1.SelectedItem, ComboItem).ItemCode
+            ss_kamoku = CType(ComboBox2.SelectedItem, ComboItem).ItemCode
+            ss_gakka = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
+            ss_course = CType(ComboBox10.SelectedItem, ComboItem).ItemCode
+            ss_year = CType(ComboBox4.SelectedItem, ComboItem).ItemCode
+            ss_class = CType(ComboBox5.SelectedItem, ComboItem).ItemCode
 
             ListView1.Items.Clear()
             Me.TextBox1.Visible = False
@@ -374,7 +374,7 @@ Public Class Form1
             Dim t_tensu As Integer
             Dim t_gakunen As Integer
 
-            ss_kamoku = (CType(ComboBox2.SelectedItem, ComboItem)).ItemCode
+            ss_kamoku = CType(ComboBox2.SelectedItem, ComboItem).ItemCode
 
             SQLC = Cn.CreateCommand
 

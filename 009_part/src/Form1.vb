@@ -8,16 +8,16 @@ Public Class Form1
         Try
             ' When the key is missing, OpenSubKey returns Nothing and the next line throws, which
             ' lands in the Catch below.
-            Dim R1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
+            Dim regkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
 
-            DB_Cnnect = DirectCast(R1.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(R1.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = regkey.GetValue("SQL_CN")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string carries the literal placeholder "[**********]", and the
             ' decoded password is put in its place. Without that placeholder the string is used as
             ' stored.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
 
-            R1.Close()
+            regkey.Close()
 
             ' Cn stays open while the form is open and is shared by every handler. It is closed
             ' only when the form closes.
@@ -139,15 +139,15 @@ Public Class Form1
             TextBox3.Text = DR1("g_name").ToString
             TextBox14.Text = DR1("co_name").ToString
 
-            Dim x As New CultureInfo("ja-JP")
-            x.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
+            Dim culture As New CultureInfo("ja-JP")
+            culture.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
 
-            TextBox4.Text = DateTime.Now.ToString("gy年MM月dd日", x)
+            TextBox4.Text = DateTime.Now.ToString("gy年MM月dd日", culture)
             ' An empty birth date leaves the box blank instead of making Parse throw.
             If DR1("seinen").ToString <> "" Then
                 ' 生年月日
                 Dim DT1 As DateTime = DateTime.Parse(DR1("seinen").ToString)
-                TextBox5.Text = DT1.ToString("gy年MM月dd日", x)
+                TextBox5.Text = DT1.ToString("gy年MM月dd日", culture)
             Else
                 TextBox5.Text = ""
             End If
@@ -172,7 +172,7 @@ Public Class Form1
             While DR2.Read()
                 ListView1.Items.Add(DR2("syoumeino").ToString, i1)
                 Dim DT1 As DateTime = DateTime.Parse(DR2("syoumeidate").ToString)
-                ListView1.Items(i1).SubItems.Add(DT1.ToString("gy年MM月dd日", x))
+                ListView1.Items(i1).SubItems.Add(DT1.ToString("gy年MM月dd日", culture))
                 i1 = i1 + 1
 
             End While
@@ -215,14 +215,14 @@ Public Class Form1
         TextBox11.Text = ListView1.SelectedItems(0).SubItems(0).Text
         TextBox4.Text = ListView1.SelectedItems(0).SubItems(1).Text
 
-        Dim pagesettng1 As System.Drawing.Printing.PageSettings = PrintDocument1.DefaultPageSettings
+        Dim pageSettings As System.Drawing.Printing.PageSettings = PrintDocument1.DefaultPageSettings
         ' Margins are in hundredths of an inch. 80 tenths of a millimetre divided by 2.54 is
         ' 31.49, which is truncated to 31.
-        Dim mgn As Integer = Int(80.0 / (254.0 / 100.0))
+        Dim margin As Integer = Int(80.0 / (254.0 / 100.0))
         '用紙を縦方向に印刷する
-        pagesettng1.Landscape = False
+        pageSettings.Landscape = False
         '余白を設定する
-        pagesettng1.Margins = New System.Drawing.Printing.Margins(mgn, mgn, mgn, mgn)
+        pageSettings.Margins = New System.Drawing.Printing.Margins(margin, margin, margin, margin)
 
         PrintDocument1.Print()
         TextBox4.Text = issueDate
@@ -251,14 +251,14 @@ Public Class Form1
         CMD1.Dispose()
 
         ' 現在の番号を取得
-        Dim W1 As Integer
-        Dim x As New CultureInfo("ja-JP")
-        x.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
+        Dim syoumeino As Integer
+        Dim culture As New CultureInfo("ja-JP")
+        culture.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
 
         If DR1.Read Then
-            W1 = DR1("syoumeino")
-            W1 = W1 + 1
-            TextBox11.Text = W1.ToString
+            syoumeino = DR1("syoumeino")
+            syoumeino = syoumeino + 1
+            TextBox11.Text = syoumeino.ToString
         Else
             TextBox11.Text = "1"
         End If
@@ -286,12 +286,12 @@ Public Class Form1
 
         ' 白紙印刷を行っていない場合のみ印刷を行う
         If CheckBox1.Checked = False Then
-            Dim pagesettng1 As System.Drawing.Printing.PageSettings = PrintDocument1.DefaultPageSettings
-            Dim mgn As Integer = Int(80.0 / (254.0 / 100.0))
+            Dim pageSettings As System.Drawing.Printing.PageSettings = PrintDocument1.DefaultPageSettings
+            Dim margin As Integer = Int(80.0 / (254.0 / 100.0))
             '用紙を縦方向に印刷する
-            pagesettng1.Landscape = False
+            pageSettings.Landscape = False
             '余白を設定する
-            pagesettng1.Margins = New System.Drawing.Printing.Margins(mgn, mgn, mgn, mgn)
+            pageSettings.Margins = New System.Drawing.Printing.Margins(margin, margin, margin, margin)
 
             PrintDocument1.Print()
         End If
@@ -307,13 +307,13 @@ Public Class Form1
         Dim DR3 As SqlDataReader = CMD1.ExecuteReader()
         CMD1.Dispose()
 
-        Dim y1 As Integer
+        Dim i1 As Integer
         ListView1.Items.Clear()
         While DR3.Read()
-            ListView1.Items.Add(DR3("syoumeino").ToString, y1)
+            ListView1.Items.Add(DR3("syoumeino").ToString, i1)
             Dim DT5 As DateTime = DateTime.Parse(DR3("syoumeidate").ToString)
-            ListView1.Items(y1).SubItems.Add(DT5.ToString("gy年MM月dd日", x))
-            y1 = y1 + 1
+            ListView1.Items(i1).SubItems.Add(DT5.ToString("gy年MM月dd日", culture))
+            i1 = i1 + 1
 
         End While
 
@@ -326,7 +326,7 @@ Public Class Form1
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim chr01 As String
+        Dim no As String
 
 
         '使用する書体とサイズ など
@@ -339,8 +339,8 @@ Public Class Form1
         With e.Graphics
             ' The number is left-padded to six places and made full-width. With prefix 第 and
             ' suffix 号, the number 42 prints as 第, four full-width spaces, ４２, 号.
-            chr01 = TextBox9.Text & StrConv(TextBox11.Text.PadLeft(6), vbWide) & TextBox12.Text
-            .DrawString(chr01, font10, Brushes.Black, 600, 50)
+            no = TextBox9.Text & StrConv(TextBox11.Text.PadLeft(6), vbWide) & TextBox12.Text
+            .DrawString(no, font10, Brushes.Black, 600, 50)
             .DrawString("氏名　　" & TextBox2.Text, font10, Brushes.Black, 600, 300)
             .DrawString(TextBox5.Text & "生", font10, Brushes.Black, 600, 330)
 
@@ -374,10 +374,10 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim W1 As DialogResult = MessageBox.Show("履歴を削除しますか？", "在学証明書発行",
+        Dim result As DialogResult = MessageBox.Show("履歴を削除しますか？", "在学証明書発行",
                                                  MessageBoxButtons.YesNo,
                                                  MessageBoxIcon.Question)
-        Select Case W1
+        Select Case result
                 Case DialogResult.Yes
                 'OK
                 Case DialogResult.No
@@ -404,15 +404,15 @@ Public Class Form1
         CMD1.Parameters.AddWithValue("@gakuid", TextBox1.Text)
         Dim DR2 As SqlDataReader = CMD1.ExecuteReader()
         CMD1.Dispose()
-        Dim x As New CultureInfo("ja-JP")
-        x.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
+        Dim culture As New CultureInfo("ja-JP")
+        culture.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
 
         Dim i1 As Integer
         ListView1.Items.Clear()
         While DR2.Read()
             ListView1.Items.Add(DR2("syoumeino").ToString, i1)
             Dim DT1 As DateTime = DateTime.Parse(DR2("syoumeidate").ToString)
-            ListView1.Items(i1).SubItems.Add(DT1.ToString("gy年MM月dd日", x))
+            ListView1.Items(i1).SubItems.Add(DT1.ToString("gy年MM月dd日", culture))
             i1 = i1 + 1
 
         End While

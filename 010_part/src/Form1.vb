@@ -10,10 +10,10 @@ Public Class Form1
             ' OpenSubKey returns Nothing when the key is absent, so the next line throws and the
             ' Catch disables all buttons.
             MyKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = CType(MyKey.GetValue("SQL_CN"), String)
+            DB_Cnnect = MyKey.GetValue("SQL_CN")
             ' This password must equal the one given to EC_password when SQL_PASSWORD was written;
             ' otherwise decryption fails and the form stays disabled.
-            DB_Password = DC_password((CType(MyKey.GetValue("SQL_PASSWORD"), String)), "a1b2c3d4e5f6g7")
+            DB_Password = DC_password(MyKey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' SQL_CN holds the marker "[**********]" where the password goes. If the marker is
             ' absent the string is used unchanged.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -192,7 +192,6 @@ Public Class Form1
         ' Parses the row text built by the list refresh. Characters 0–4 are the ID and the name
         ' starts at index 7, after the two spaces, so "AB001  Art" gives "AB001" and "Art".
         TextBox1.Text = MyText.Substring(0, 5)
-        MyText = ListBox1.SelectedItem.ToString
         TextBox2.Text = MyText.Substring(7, Len(MyText) - 7)
     End Sub
 

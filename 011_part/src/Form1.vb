@@ -27,14 +27,14 @@ Public Class Form1
         DBcount = 0
         Button1.Enabled = False
         Try
-            Dim r As Microsoft.Win32.RegistryKey
-            r = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = r.GetValue("SQL_CN")
-            DB_Password = DC_password(r.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
+            Dim regkey As Microsoft.Win32.RegistryKey
+            regkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
+            DB_Cnnect = regkey.GetValue("SQL_CN")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string carries a placeholder that is replaced with the decoded
             ' password.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
-            r.Close()
+            regkey.Close()
             Cn.ConnectionString = DB_Cnnect
             Cn.Open()
             ComboBox1.Items.Add(New ComboItem("在学証明書発行台帳", "0"))
@@ -76,10 +76,10 @@ Public Class Form1
         RC = MessageBox.Show("印刷プレビューを表示しますか？", "証明書発行台帳",
                              MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
         Select Case RC
-            Case MsgBoxResult.Yes
+            Case DialogResult.Yes
                 PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
                 PrintPreviewDialog1.ShowDialog()
-            Case MsgBoxResult.No
+            Case DialogResult.No
                 ' Mono's print preview leaves its own preview controller on the document: hand it a
                 ' standard one, so that this prints to the printer.
                 PrintDocument1.PrintController = New StandardPrintController()
@@ -159,7 +159,7 @@ Public Class Form1
         Static Page As Integer = 1
         Static CNL As Integer = 0
 
-        Dim CNT As Integer = False           '表示数
+        Dim CNT As Integer = 0           '表示数
         Dim M_left As Integer           '左余白
         Dim M_top As Integer            '上余白
         Dim M_Height As Single          '１行

@@ -18,8 +18,8 @@ Public Class Form1
             Dim RegKey As Microsoft.Win32.RegistryKey
 
             RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = CType(RegKey.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(CType(RegKey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = RegKey.GetValue("SQL_CN")
+            DB_Password = DC_password(RegKey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds the placeholder [**********], which is replaced
             ' by the SQL_PASSWORD value after it passes through DC_password.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -140,7 +140,6 @@ Public Class Form1
         Cmd.Dispose()
         RS.Close()
 
-        Dim Wks2 As String = String.Empty
 
         ' The second query reuses the command and its @id parameter. The inner join hides t_risyuu
         ' rows with no matching m_kamoku row, and since saving deletes every row of the pattern
@@ -207,9 +206,9 @@ Public Class Form1
         ' The new row is last, so Items(Count - 1) addresses it. New rows default to year 1 and 必.
         ListView1.Items.Add(Wks, ListView1.Items.Count - 1)
 
-        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(Wks2).ToString()
-        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add("1").ToString()
-        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add("必").ToString()
+        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(Wks2)
+        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add("1")
+        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add("必")
     End Sub
 
     '-----------------------------------------------------------------------------------------------------
@@ -328,7 +327,6 @@ Public Class Form1
         Cmd.Dispose()
         RS.Close()
 
-        Dim Wks2 As String = String.Empty
 
         Cmd.CommandText = "SELECT m_kamoku.kamokuid, k_name,r_gakunen,r_kubun FROM t_risyuu INNER JOIN m_kamoku ON  m_kamoku.kamokuid = t_risyuu.kamokuid  WHERE risyu_p_id = @id ORDER BY kamokuid "
         RS = Cmd.ExecuteReader

@@ -14,10 +14,10 @@ Public Class Form1
             ' OpenSubKey returns Nothing when the key is missing, so the next line throws and the
             ' Catch handles it.
             reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = DirectCast(reg.GetValue("SQL_CN"), String)
+            DB_Cnnect = reg.GetValue("SQL_CN")
             ' This passphrase must match the one used with EC_password when SQL_PASSWORD was
             ' written. If it does not, decryption fails and the Catch disables the buttons.
-            DB_Password = DC_password(DirectCast(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Password = DC_password(reg.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string has a placeholder token where the password goes, and
             ' the decrypted SQL_PASSWORD value replaces it here.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -190,7 +190,6 @@ Public Class Form1
         ' This parse works by position. For "ABC123  Name", characters 0 to 5 give the ID and the
         ' name starts at index 8. An ID of another length shifts both fields.
         TextBox1.Text = bf.Substring(0, 6)
-        bf = ListBox1.SelectedItem.ToString
         TextBox2.Text = bf.Substring(8, Len(bf) - 8)
 
     End Sub
@@ -203,7 +202,7 @@ Public Class Form1
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim res As DialogResult = OpenFileDialog1.ShowDialog()
-        Dim filep As String = OpenFileDialog1.FileName
+        Dim filePath As String = OpenFileDialog1.FileName
 
         If res = DialogResult.OK Then
             Dim reader As StreamReader = Nothing
@@ -212,7 +211,7 @@ Public Class Form1
             bf = String.Empty
             Dim i As Integer
             Try
-                reader = New StreamReader(filep, Encoding.Default)
+                reader = New StreamReader(filePath, Encoding.Default)
                 ListBox1.Items.Clear()
 
                 '高校テーブルの設定
@@ -287,7 +286,7 @@ Public Class Form1
                 MessageBox.Show("次のエラーが発生したため入力できません。" & i & "行目" & vbCrLf & ex.Message, "ファイル入力")
                 Button2.Enabled = False
             Finally
-                If reader Is Nothing = False Then
+                If reader IsNot Nothing Then
                     reader.Close()
                     reader.Dispose()
                 End If

@@ -6,7 +6,6 @@ using System.Linq;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.Win32;
 
 namespace 履修パターン設定
@@ -392,17 +391,15 @@ namespace 履修パターン設定
                 // Each designer property unhooks handlers from the old control and hooks them to
                 // the new one, so replacing a control never leaves a stale or doubled
                 // subscription.
-                EventHandler value1 = ComboBox1_SelectedIndexChanged;
-                var withBlock = _ComboBox1;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ComboBox1_SelectedIndexChanged;
+                if (_ComboBox1 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _ComboBox1.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox1 = value;
-                withBlock = _ComboBox1;
-                if (withBlock is object)
+                if (_ComboBox1 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _ComboBox1.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -433,20 +430,18 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ListView1_SelectedIndexChanged;
-                MouseEventHandler value2 = ListView1_MouseWheel;
-                var withBlock = _ListView1;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ListView1_SelectedIndexChanged;
+                MouseEventHandler mouseWheel = ListView1_MouseWheel;
+                if (_ListView1 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
-                    withBlock.MouseWheel -= value2;
+                    _ListView1.SelectedIndexChanged -= selectedIndexChanged;
+                    _ListView1.MouseWheel -= mouseWheel;
                 }
                 _ListView1 = value;
-                withBlock = _ListView1;
-                if (withBlock is object)
+                if (_ListView1 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
-                    withBlock.MouseWheel += value2;
+                    _ListView1.SelectedIndexChanged += selectedIndexChanged;
+                    _ListView1.MouseWheel += mouseWheel;
                 }
             }
         }
@@ -462,17 +457,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = Button1_Click;
-                var withBlock = _Button1;
-                if (withBlock is object)
+                EventHandler click = Button1_Click;
+                if (_Button1 is object)
                 {
-                    withBlock.Click -= value1;
+                    _Button1.Click -= click;
                 }
                 _Button1 = value;
-                withBlock = _Button1;
-                if (withBlock is object)
+                if (_Button1 is object)
                 {
-                    withBlock.Click += value1;
+                    _Button1.Click += click;
                 }
             }
         }
@@ -488,20 +481,18 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ComboBox4_Validated;
-                EventHandler value2 = ComboBox4_SelectedIndexChanged;
-                var withBlock = _ComboBox4;
-                if (withBlock is object)
+                EventHandler validated = ComboBox4_Validated;
+                EventHandler selectedIndexChanged = ComboBox4_SelectedIndexChanged;
+                if (_ComboBox4 is object)
                 {
-                    withBlock.Validated -= value1;
-                    withBlock.SelectedIndexChanged -= value2;
+                    _ComboBox4.Validated -= validated;
+                    _ComboBox4.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox4 = value;
-                withBlock = _ComboBox4;
-                if (withBlock is object)
+                if (_ComboBox4 is object)
                 {
-                    withBlock.Validated += value1;
-                    withBlock.SelectedIndexChanged += value2;
+                    _ComboBox4.Validated += validated;
+                    _ComboBox4.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -517,17 +508,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ComboBox5_SelectedIndexChanged;
-                var withBlock = _ComboBox5;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ComboBox5_SelectedIndexChanged;
+                if (_ComboBox5 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _ComboBox5.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox5 = value;
-                withBlock = _ComboBox5;
-                if (withBlock is object)
+                if (_ComboBox5 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _ComboBox5.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -543,17 +532,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = Button2_Click;
-                var withBlock = _Button2;
-                if (withBlock is object)
+                EventHandler click = Button2_Click;
+                if (_Button2 is object)
                 {
-                    withBlock.Click -= value1;
+                    _Button2.Click -= click;
                 }
                 _Button2 = value;
-                withBlock = _Button2;
-                if (withBlock is object)
+                if (_Button2 is object)
                 {
-                    withBlock.Click += value1;
+                    _Button2.Click += click;
                 }
             }
         }
@@ -569,17 +556,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = Button3_Click;
-                var withBlock = _Button3;
-                if (withBlock is object)
+                EventHandler click = Button3_Click;
+                if (_Button3 is object)
                 {
-                    withBlock.Click -= value1;
+                    _Button3.Click -= click;
                 }
                 _Button3 = value;
-                withBlock = _Button3;
-                if (withBlock is object)
+                if (_Button3 is object)
                 {
-                    withBlock.Click += value1;
+                    _Button3.Click += click;
                 }
             }
         }
@@ -595,17 +580,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = TabControl1_SelectedIndexChanged;
-                var withBlock = _TabControl1;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = TabControl1_SelectedIndexChanged;
+                if (_TabControl1 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _TabControl1.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _TabControl1 = value;
-                withBlock = _TabControl1;
-                if (withBlock is object)
+                if (_TabControl1 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _TabControl1.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -636,17 +619,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ComboBox3_SelectedIndexChanged;
-                var withBlock = _ComboBox3;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ComboBox3_SelectedIndexChanged;
+                if (_ComboBox3 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _ComboBox3.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox3 = value;
-                withBlock = _ComboBox3;
-                if (withBlock is object)
+                if (_ComboBox3 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _ComboBox3.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -662,17 +643,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ComboBox2_SelectedIndexChanged;
-                var withBlock = _ComboBox2;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ComboBox2_SelectedIndexChanged;
+                if (_ComboBox2 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _ComboBox2.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox2 = value;
-                withBlock = _ComboBox2;
-                if (withBlock is object)
+                if (_ComboBox2 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _ComboBox2.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -733,17 +712,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                TypeValidationEventHandler value1 = MaskedTextBox1_TypeValidationCompleted;
-                var withBlock = _MaskedTextBox1;
-                if (withBlock is object)
+                TypeValidationEventHandler typeValidationCompleted = MaskedTextBox1_TypeValidationCompleted;
+                if (_MaskedTextBox1 is object)
                 {
-                    withBlock.TypeValidationCompleted -= value1;
+                    _MaskedTextBox1.TypeValidationCompleted -= typeValidationCompleted;
                 }
                 _MaskedTextBox1 = value;
-                withBlock = _MaskedTextBox1;
-                if (withBlock is object)
+                if (_MaskedTextBox1 is object)
                 {
-                    withBlock.TypeValidationCompleted += value1;
+                    _MaskedTextBox1.TypeValidationCompleted += typeValidationCompleted;
                 }
             }
         }
@@ -804,17 +781,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                KeyPressEventHandler value1 = TextBox1_KeyPress;
-                var withBlock = _TextBox1;
-                if (withBlock is object)
+                KeyPressEventHandler keyPress = TextBox1_KeyPress;
+                if (_TextBox1 is object)
                 {
-                    withBlock.KeyPress -= value1;
+                    _TextBox1.KeyPress -= keyPress;
                 }
                 _TextBox1 = value;
-                withBlock = _TextBox1;
-                if (withBlock is object)
+                if (_TextBox1 is object)
                 {
-                    withBlock.KeyPress += value1;
+                    _TextBox1.KeyPress += keyPress;
                 }
             }
         }
@@ -860,17 +835,15 @@ namespace 履修パターン設定
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler value1 = ComboBox10_SelectedIndexChanged;
-                var withBlock = _ComboBox10;
-                if (withBlock is object)
+                EventHandler selectedIndexChanged = ComboBox10_SelectedIndexChanged;
+                if (_ComboBox10 is object)
                 {
-                    withBlock.SelectedIndexChanged -= value1;
+                    _ComboBox10.SelectedIndexChanged -= selectedIndexChanged;
                 }
                 _ComboBox10 = value;
-                withBlock = _ComboBox10;
-                if (withBlock is object)
+                if (_ComboBox10 is object)
                 {
-                    withBlock.SelectedIndexChanged += value1;
+                    _ComboBox10.SelectedIndexChanged += selectedIndexChanged;
                 }
             }
         }
@@ -879,16 +852,16 @@ namespace 履修パターン設定
         {
             try
             {
-                RegistryKey obj;
+                RegistryKey regkey;
                 // Reads connection settings from the current user's registry; a missing key leaves
-                // obj null and is reported through the catch below.
-                obj = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
-                Module1.DB_Cnnect = (string)obj.GetValue("SQL_CN");
-                Module1.DB_Password = Module1.DC_password((string)obj.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
+                // regkey null and is reported through the catch below.
+                regkey = Registry.CurrentUser.OpenSubKey("software\\jalmetra\\学生管理システム");
+                Module1.DB_Cnnect = (string)regkey.GetValue("SQL_CN");
+                Module1.DB_Password = Module1.DC_password((string)regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7");
                 // The stored connection string carries a placeholder that is replaced with the
                 // decoded password before connecting.
                 Module1.DB_Cnnect = Module1.DB_Cnnect.Replace("[**********]", Module1.DB_Password);
-                obj.Close();
+                regkey.Close();
 
                 // データベースに接続
                 Module1.Cn.ConnectionString = Module1.DB_Cnnect;
@@ -980,7 +953,7 @@ namespace 履修パターン設定
             // Left offset of the fourth column is the sum of the first three column widths, 100 +
             // 150 + 50 = 300 with the widths set at load, unless the user has resized columns.
             columnWidth = 0;
-            for (int i = 0, loopTo = 2; i <= loopTo; i++)
+            for (int i = 0; i <= 2; i++)
                 columnWidth = columnWidth + ListView1.Columns[i].Width;
 
             // コンボボックスを表示する
@@ -1129,12 +1102,11 @@ namespace 履修パターン設定
             string code;
             string name;
             // Button2 is enabled only while ComboBox5 has a selection.
-            var wComboItem_code = ((ComboItem)ComboBox5.SelectedItem);
-            code = wComboItem_code.ItemCode;
-            name = wComboItem_code.ItemName;
+            var item = (ComboItem)ComboBox5.SelectedItem;
+            code = item.ItemCode;
+            name = item.ItemName;
             int i;
-            var loopTo = ListView1.Items.Count - 1;
-            for (i = 0; i <= loopTo; i++)
+            for (i = 0; i <= ListView1.Items.Count - 1; i++)
             {
                 ListView1.Items[i].SubItems[2].Text = code;
                 ListView1.Items[i].SubItems[3].Text = name;
@@ -1150,10 +1122,9 @@ namespace 履修パターン設定
             System.Data.SqlClient.SqlCommand Cm = Module1.Cn.CreateCommand();
 
             // 各学生の履修パターンを更新
-            var loopTo = ListView1.Items.Count - 1;
             // Each displayed row is written back, changed or not; an empty code cell sends an
             // empty string as risyu_p_id.
-            for (i = 0; i <= loopTo; i++)
+            for (i = 0; i <= ListView1.Items.Count - 1; i++)
             {
                 Cm.CommandText = "UPDATE m_gakusei SET risyu_p_id = @risyu_p_id WHERE gakuid = @gakuid";
                 // The same command is reused for every row, so parameters from the previous row
@@ -1279,7 +1250,7 @@ namespace 履修パターン設定
                     while (Dr.Read())
                     {
                         // count tracks the index of the item just added, so the subitems are
-                        // attached to that row; it depends on the list being cleared at 1154
+                        // attached to that row; it depends on the list being cleared above
                         // first.
                         ListView1.Items.Add(Dr["gakuid"].ToString(), count);
                         ListView1.Items[count].SubItems.Add(Dr["name"].ToString());
@@ -1314,7 +1285,7 @@ namespace 履修パターン設定
         {
             // Only the digits 0 to 9 and backspace are let through; together with MaxLength 4 this
             // keeps the entry year to at most four digits.
-            if ((Operators.CompareString(Conversions.ToString(e.KeyChar), "0", false) < 0 | Operators.CompareString(Conversions.ToString(e.KeyChar), "9", false) > 0) && Conversions.ToString(e.KeyChar) != "\b")
+            if ((e.KeyChar < '0' || e.KeyChar > '9') && e.KeyChar != '\b')
             {
                 // 押したキーの処理を行わない
                 e.Handled = true;

@@ -9,9 +9,7 @@ Public Class Form1
     Dim DBcount As Integer
 
     ''' <summary>
-    ''' This constant serves two roles: it is the number of labels per page in PrintPage, and it is
-    ''' the index of the postal code column (郵便番号) in ListView1. Changing it for one role breaks the
-    ''' other.
+    ''' The number of labels per page in PrintPage.
     ''' </summary>
     Private Const DB_LINE As Integer = 10
 
@@ -39,36 +37,36 @@ Public Class Form1
             Cn.Open()
 
             'COMMANDオブジェクトのインスタンスを生成
-            Dim starcmd As SqlCommand
-            Dim starDataReader As SqlDataReader
+            Dim cmd As SqlCommand
+            Dim DataReader As SqlDataReader
 
             'コマンドオブジェクトに接続オブジェクトを代入
-            starcmd = Cn.CreateCommand
-            starcmd.CommandText = "SELECT * FROM m_gakka" 'ヘッダーデータの取得
-            starDataReader = starcmd.ExecuteReader
-            starcmd.Dispose()
+            cmd = Cn.CreateCommand
+            cmd.CommandText = "SELECT * FROM m_gakka" 'ヘッダーデータの取得
+            DataReader = cmd.ExecuteReader
+            cmd.Dispose()
 
             '学科マスタをリードし、コンボボックスに登録
             'コンボボックスは0から始まり、items.countは画面とは逆に番号が決まる
-            Do While starDataReader.Read()
-                Me.ComboBox1.Items.Add(New ComboItem(starDataReader.Item("g_name").ToString(), starDataReader.Item("gakkaid").ToString()))
+            Do While DataReader.Read()
+                Me.ComboBox1.Items.Add(New ComboItem(DataReader.Item("g_name").ToString(), DataReader.Item("gakkaid").ToString()))
             Loop
             ' Starting with no selection leaves Text empty, so the search treats the field as
             ' unset.
             ComboBox1.SelectedIndex = -1
-            starDataReader.Close()
+            DataReader.Close()
 
             'クラスマスタを読込、コンボボックスに登録
-            starcmd.CommandText = "SELECT * FROM m_class"
-            starDataReader = starcmd.ExecuteReader()
-            starcmd.Dispose()
-            Do While starDataReader.Read()
-                Me.ComboBox3.Items.Add(New ComboItem(starDataReader.Item("c_name").ToString(), starDataReader.Item("classid").ToString()))
-                Me.ComboBox5.Items.Add(New ComboItem(starDataReader.Item("c_name").ToString(), starDataReader.Item("classid").ToString()))
+            cmd.CommandText = "SELECT * FROM m_class"
+            DataReader = cmd.ExecuteReader()
+            cmd.Dispose()
+            Do While DataReader.Read()
+                Me.ComboBox3.Items.Add(New ComboItem(DataReader.Item("c_name").ToString(), DataReader.Item("classid").ToString()))
+                Me.ComboBox5.Items.Add(New ComboItem(DataReader.Item("c_name").ToString(), DataReader.Item("classid").ToString()))
             Loop
             ComboBox3.SelectedIndex = -1
             ComboBox5.SelectedIndex = -1
-            starDataReader.Close()
+            DataReader.Close()
 
             '学年部分はコードを変換しない
             Me.ComboBox2.Items.Add(New ComboItem("1", "1"))
@@ -290,22 +288,22 @@ Public Class Form1
             Dim count As Integer
             count = 0
             'COMMANDオブジェクトのインスタンスを生成
-            Dim starcmd As SqlCommand
-            Dim starDataReader As SqlDataReader
+            Dim cmd As SqlCommand
+            Dim DataReader As SqlDataReader
             'コマンドオブジェクトに接続オブジェクトを代入
-            starcmd = Cn.CreateCommand
-            starcmd.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid" 'ヘッダーデータの取得
-            starcmd.Parameters.AddWithValue("@gakkaid", GakkaCode)
-            starDataReader = starcmd.ExecuteReader
-            starcmd.Dispose()
+            cmd = Cn.CreateCommand
+            cmd.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid" 'ヘッダーデータの取得
+            cmd.Parameters.AddWithValue("@gakkaid", GakkaCode)
+            DataReader = cmd.ExecuteReader
+            cmd.Dispose()
 
             'コースを読み取り、カウントする
             ComboBox10.Items.Clear()
-            Do While starDataReader.Read()
-                ComboBox10.Items.Add(New ComboItem(starDataReader.Item("co_name").ToString(), starDataReader.Item("courseid").ToString()))
+            Do While DataReader.Read()
+                ComboBox10.Items.Add(New ComboItem(DataReader.Item("co_name").ToString(), DataReader.Item("courseid").ToString()))
                 count = count + 1
             Loop
-            starDataReader.Close()
+            DataReader.Close()
 
             ' With no courses, a blank item with code "00" is selected automatically. This also
             ' fires ComboBox10_SelectedIndexChanged, which enables search.
@@ -374,8 +372,8 @@ Public Class Form1
     '****************************************
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Only digit keys and backspace (&H8) are accepted for the entry year.
-        If CType(e.KeyChar, String) < "0" Or CType(e.KeyChar, String) > "9" Then
-            If Not e.KeyChar = Chr(&H8) Then
+        If e.KeyChar < "0" Or e.KeyChar > "9" Then
+            If Not e.KeyChar = vbBack Then
                 e.Handled = True
             End If
         End If
@@ -517,7 +515,7 @@ Public Class Form1
             'ラベルスタート処理（偶数印刷時下の開始行に送る）
             MoziStart = Mar_top + H_size * (GyouSuu \ 2)
             '郵便番号印刷
-            e.Graphics.DrawString(ListView1.Items(MoziRetu).SubItems(DB_LINE).Text, DefaultFont, Brushes.Black, Honbun_left + Mar_left + W_size * SainyuKaiSu, MoziStart + 20)
+            e.Graphics.DrawString(ListView1.Items(MoziRetu).SubItems(10).Text, DefaultFont, Brushes.Black, Honbun_left + Mar_left + W_size * SainyuKaiSu, MoziStart + 20)
             '住所１印刷
             e.Graphics.DrawString(ListView1.Items(MoziRetu).SubItems(11).Text, DefaultFont, Brushes.Black, Furikana_left + Mar_left + W_size * SainyuKaiSu, MoziStart + 40)
             '住所２印刷

@@ -12,8 +12,8 @@ Public Class Form1
             Dim rKey As RegistryKey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
 
             'レジストリよりデータベース接続文字を取得する
-            DB_Cnnect = DirectCast(rKey.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(rKey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = rKey.GetValue("SQL_CN")
+            DB_Password = DC_password(rKey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string must contain this exact placeholder for the password to
             ' be inserted.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -53,8 +53,8 @@ Public Class Form1
         ' 1.
         ListView1.Clear()                           'リストビューをクリアする
         With ListView1                              '明細一覧の構成
-            .Columns.Add("No", CInt(80))
-            .Columns.Add("発行日", CInt(150))
+            .Columns.Add("No", 80)
+            .Columns.Add("発行日", 150)
         End With
 
 
@@ -154,7 +154,7 @@ Public Class Form1
             ListView1.Items.Clear()
             Dim Row As Integer = 0
             While (Rd1.Read)
-                ListView1.Items.Add(Rd1("syoumeino").ToString, CInt(Row))         '明細一覧の出力
+                ListView1.Items.Add(Rd1("syoumeino").ToString, Row)         '明細一覧の出力
                 Dim syoumeidate As DateTime = DateTime.Parse(Rd1("syoumeidate").ToString)
                 ' Items(Row) is the item just added, because the list was cleared first and Row
                 ' counts additions.
@@ -196,12 +196,12 @@ Public Class Form1
         TextBox11.Text = ListView1.SelectedItems.Item(0).SubItems.Item(0).Text    '発行者号
         TextBox4.Text = ListView1.SelectedItems.Item(0).SubItems.Item(1).Text     '発行日
         '卒業証書印刷
-        Dim pps As Printing.PageSettings = PrintDocument1.DefaultPageSettings
+        Dim pageSettings As Printing.PageSettings = PrintDocument1.DefaultPageSettings
         ' PageSettings margins are in hundredths of an inch: 20 / 2.54 * 4 = 31.49, truncated to
         ' 31 on every side.
-        Dim pmgs As Integer = CInt(Int(20 / 2.54 * 4))  '余白を指定
-        pps.Landscape = False                       '縦印刷を指定
-        pps.Margins = New Printing.Margins(pmgs, pmgs, pmgs, pmgs)   '余白
+        Dim margin As Integer = CInt(Int(20 / 2.54 * 4))  '余白を指定
+        pageSettings.Landscape = False                       '縦印刷を指定
+        pageSettings.Margins = New Printing.Margins(margin, margin, margin, margin)   '余白
         PrintDocument1.Print()
         TextBox4.Text = issueDate
         MessageBox.Show("証明書が再発行されました。", "印刷")
@@ -248,10 +248,10 @@ Public Class Form1
         ' A blank issue (CheckBox1) records the number in the history without printing.
         If CheckBox1.Checked = False Then           '白紙発行処理が選択されていない場合
             '卒業証書印刷
-            Dim pps As Printing.PageSettings = PrintDocument1.DefaultPageSettings
-            Dim pmgs As Integer = CInt(Int(20 / 2.54 * 4))  '余白を指定
-            pps.Landscape = False                       '縦印刷を指定
-            pps.Margins = New Printing.Margins(pmgs, pmgs, pmgs, pmgs)   '余白
+            Dim pageSettings As Printing.PageSettings = PrintDocument1.DefaultPageSettings
+            Dim margin As Integer = CInt(Int(20 / 2.54 * 4))  '余白を指定
+            pageSettings.Landscape = False                       '縦印刷を指定
+            pageSettings.Margins = New Printing.Margins(margin, margin, margin, margin)   '余白
             PrintDocument1.Print()
         End If
 
@@ -264,7 +264,7 @@ Public Class Form1
         ListView1.Items.Clear()
         Dim Row As Integer = 0
         While (Rd2.Read)
-            ListView1.Items.Add(Rd2("syoumeino").ToString, CInt(Row))         '明細一覧の出力
+            ListView1.Items.Add(Rd2("syoumeino").ToString, Row)         '明細一覧の出力
             Dim syoumeidate2 As DateTime = DateTime.Parse(Rd2("syoumeidate").ToString)
             ListView1.Items(Row).SubItems.Add(syoumeidate2.ToString("gy年MM月dd日", Culture))
             Row = Row + 1
@@ -279,40 +279,38 @@ Public Class Form1
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Static N As Integer = 0
-        Dim S1 As String
-        Dim B1 As Font, B2 As Font
-        B1 = New Font("ＭＳ 明朝", 20)
-        B2 = New Font("ＭＳ 明朝", 10)
+        Dim no As String
+        Dim font20 As Font, font10 As Font
+        font20 = New Font("ＭＳ 明朝", 20)
+        font10 = New Font("ＭＳ 明朝", 10)
 
-        e.Graphics.DrawString("　卒　業　証　明　書", B1, Brushes.Black, 250, 100)
-        B1.Dispose()
-        With (e.Graphics)
-            S1 = TextBox9.Text & StrConv(TextBox11.Text.PadLeft(6), VbStrConv.Wide) & TextBox12.Text
-            .DrawString(S1, B2, Brushes.Black, 600, 50)      '発行者号
-            .DrawString(TextBox4.Text, B2, Brushes.Black, 600, 80)      '発行日
+        e.Graphics.DrawString("　卒　業　証　明　書", font20, Brushes.Black, 250, 100)
+        font20.Dispose()
+        With e.Graphics
+            no = TextBox9.Text & StrConv(TextBox11.Text.PadLeft(6), VbStrConv.Wide) & TextBox12.Text
+            .DrawString(no, font10, Brushes.Black, 600, 50)      '発行者号
+            .DrawString(TextBox4.Text, font10, Brushes.Black, 600, 80)      '発行日
 
-            .DrawString("氏名　　" & TextBox2.Text, B2, Brushes.Black, 600, 300)       '氏名
-            .DrawString(TextBox5.Text & "生", B2, Brushes.Black, 600, 330)      '生年月日
+            .DrawString("氏名　　" & TextBox2.Text, font10, Brushes.Black, 600, 300)       '氏名
+            .DrawString(TextBox5.Text & "生", font10, Brushes.Black, 600, 330)      '生年月日
 
-            .DrawString("上記の者は　" & TextBox13.Text & "　本学", B2, Brushes.Black, 150, 500)     '卒業年月日
+            .DrawString("上記の者は　" & TextBox13.Text & "　本学", font10, Brushes.Black, 150, 500)     '卒業年月日
             ' With no course name the department and closing sentence share one line; otherwise
             ' department and course go on separate lines.
             If TextBox14.Text = "" Then
-                .DrawString(TextBox3.Text & "を卒業したことを証明します。", B2, Brushes.Black, 150, 550)
+                .DrawString(TextBox3.Text & "を卒業したことを証明します。", font10, Brushes.Black, 150, 550)
             Else
-                .DrawString(TextBox3.Text, B2, Brushes.Black, 150, 530)
-                .DrawString(TextBox14.Text & "を卒業したことを証明します。", B2, Brushes.Black, 150, 560)
+                .DrawString(TextBox3.Text, font10, Brushes.Black, 150, 530)
+                .DrawString(TextBox14.Text & "を卒業したことを証明します。", font10, Brushes.Black, 150, 560)
             End If
 
-            .DrawString(TextBox6.Text, B2, Brushes.Black, 350, 800)       '学校名
-            .DrawString(TextBox7.Text & "　" & TextBox8.Text, B2, Brushes.Black, 500, 900)       '学校役職名
+            .DrawString(TextBox6.Text, font10, Brushes.Black, 350, 800)       '学校名
+            .DrawString(TextBox7.Text & "　" & TextBox8.Text, font10, Brushes.Black, 500, 900)       '学校役職名
 
         End With
-        B2.Dispose()
+        font10.Dispose()
         ' A certificate is always one page.
         e.HasMorePages = False
-        N = 0
     End Sub
 
     ''' <summary>
@@ -350,7 +348,7 @@ Public Class Form1
             ListView1.Items.Clear()
             Dim Row As Integer = 0
             While (Rd.Read)
-                ListView1.Items.Add(Rd("syoumeino").ToString, CInt(Row))         '明細一覧の出力
+                ListView1.Items.Add(Rd("syoumeino").ToString, Row)         '明細一覧の出力
                 Dim syoumeidate As DateTime = DateTime.Parse(Rd("syoumeidate").ToString)
                 ListView1.Items(Row).SubItems.Add(syoumeidate.ToString("gy年MM月dd日", Culture))
                 Row = Row + 1

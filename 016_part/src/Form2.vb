@@ -63,7 +63,7 @@ Public Class Form2
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim CmdSql As SqlCommand
         Dim Sql As String
-        Dim sr As SqlDataReader
+        Dim Rd As SqlDataReader
         Dim i As Integer
 
         ' The list is rebuilt below, which drops the selection.
@@ -96,36 +96,36 @@ Public Class Form2
         Sql = Sql & " ORDER BY nendo,gakuid"
 
         CmdSql.CommandText = Sql
-        sr = CmdSql.ExecuteReader()
+        Rd = CmdSql.ExecuteReader()
         CmdSql.Dispose()
 
         '日付をシステム和暦に変換するためのデータ
-        Dim DoutDT As New System.Globalization.CultureInfo("ja-JP")
+        Dim Culture As New System.Globalization.CultureInfo("ja-JP")
         ' With JapaneseCalendar, "gy" gives era and era year, e.g. 2001-04-01 becomes 平成13年04月01日.
-        DoutDT.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
+        Culture.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar()
 
         'リストビューの初期化
         ListView1.Items.Clear()
 
-        While sr.Read()
+        While Rd.Read()
             Dim dt As DateTime  '日付データの取得用
             ' i counts rows in the cleared list, so Items(i) is the row just added.
-            ListView1.Items.Add(sr("gakuid").ToString(), i)     '学生番号
-            ListView1.Items(i).SubItems.Add(sr("name").ToString()) '氏名
-            ListView1.Items(i).SubItems.Add(sr("furigana").ToString()) 'カナ氏名
+            ListView1.Items.Add(Rd("gakuid").ToString(), i)     '学生番号
+            ListView1.Items(i).SubItems.Add(Rd("name").ToString()) '氏名
+            ListView1.Items(i).SubItems.Add(Rd("furigana").ToString()) 'カナ氏名
             ' A DBNull value gives "", which leaves the cell blank.
-            If sr("seinen").ToString <> "" Then '生年月日
-                dt = DateTime.Parse(sr("seinen").ToString)
-                ListView1.Items(i).SubItems.Add(dt.ToString("gy年MM月dd日", DoutDT))
+            If Rd("seinen").ToString <> "" Then '生年月日
+                dt = DateTime.Parse(Rd("seinen").ToString)
+                ListView1.Items(i).SubItems.Add(dt.ToString("gy年MM月dd日", Culture))
             Else
                 ' Add a blank cell so the later columns stay aligned.
                 ListView1.Items(i).SubItems.Add("")
             End If
-            ListView1.Items(i).SubItems.Add(sr("nendo").ToString()) '入学年度
+            ListView1.Items(i).SubItems.Add(Rd("nendo").ToString()) '入学年度
 
-            If sr("sotsudate").ToString <> "" Then '卒業年月日
-                dt = DateTime.Parse(sr("sotsudate").ToString)
-                ListView1.Items(i).SubItems.Add(dt.ToString("gy年MM月dd日", DoutDT))    '卒業年月日
+            If Rd("sotsudate").ToString <> "" Then '卒業年月日
+                dt = DateTime.Parse(Rd("sotsudate").ToString)
+                ListView1.Items(i).SubItems.Add(dt.ToString("gy年MM月dd日", Culture))    '卒業年月日
             End If
 
             i = i + 1
@@ -134,14 +134,14 @@ Public Class Form2
                 Exit While
             End If
         End While
-        sr.Close()
+        Rd.Close()
 
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Typed keys allow only digits and backspace.
-        If CType(e.KeyChar, String) < "0" Or CType(e.KeyChar, String) > "9" Then
-            If CType(e.KeyChar, String) <> Chr(8) Then
+        If e.KeyChar < "0" Or e.KeyChar > "9" Then
+            If e.KeyChar <> vbBack Then
                 e.Handled = True
             End If
         End If

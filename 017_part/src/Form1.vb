@@ -9,11 +9,11 @@ Public Class Form1
 
         Try
             Dim regkey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = DirectCast(regkey.GetValue("SQL_CN"), String)
+            DB_Cnnect = regkey.GetValue("SQL_CN")
 
             'パスワード復号化
 
-            DB_Password = DC_password(DirectCast(regkey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
 
             ' The stored connection string holds a bracketed marker where the password goes. It
             ' must contain that exact text, or the decrypted password is never inserted.
@@ -25,7 +25,7 @@ Public Class Form1
 
             Dim i As Integer = 0
             Dim cmd1 As SqlCommand = Cn.CreateCommand           'SQLコマンドを生成する
-            cmd1.CommandText = ("SELECT * FROM m_gakka")          'SQL文
+            cmd1.CommandText = "SELECT * FROM m_gakka"          'SQL文
             'SQLコマンドを実行するためのReaderを取得する
             Dim cmr1 As SqlDataReader = cmd1.ExecuteReader()
             cmd1.Dispose()
@@ -81,56 +81,56 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim cmd3 As SqlCommand
+        Dim cmd1 As SqlCommand
         Dim gakkaid As String = String.Empty
         gakkaid = DirectCast(ComboBox1.SelectedItem, ComboItem).ItemCode
 
-        cmd3 = Cn.CreateCommand           'SQLコマンドを生成する
+        cmd1 = Cn.CreateCommand           'SQLコマンドを生成する
         ' A row with the same courseid and gakkaid is renamed; otherwise a new row is inserted.
-        cmd3.CommandText = ("SELECT * FROM m_course WHERE courseid = @courseid 　AND gakkaid = @gakkaid ")           'SQL文
-        cmd3.Parameters.AddWithValue("@courseid", TextBox1.Text)
-        cmd3.Parameters.AddWithValue("@gakkaid", gakkaid)
+        cmd1.CommandText = "SELECT * FROM m_course WHERE courseid = @courseid 　AND gakkaid = @gakkaid "           'SQL文
+        cmd1.Parameters.AddWithValue("@courseid", TextBox1.Text)
+        cmd1.Parameters.AddWithValue("@gakkaid", gakkaid)
         ' @co_name is set now because the same command and parameters are reused for the UPDATE or
         ' INSERT. The SELECT ignores it.
-        cmd3.Parameters.AddWithValue("@co_name", TextBox2.Text)
+        cmd1.Parameters.AddWithValue("@co_name", TextBox2.Text)
 
         'SQLコマンドを実行するためのReaderを取得する
-        Dim cmr1 As SqlDataReader = cmd3.ExecuteReader()
+        Dim cmr1 As SqlDataReader = cmd1.ExecuteReader()
 
         Dim code As String
         If cmr1.Read() Then
             cmr1.Close()
-            cmd3.CommandText = "UPDATE  m_course SET co_name = @co_name  WHERE courseid = @courseid AND gakkaid = @gakkaid "
-            cmd3.ExecuteNonQuery()
+            cmd1.CommandText = "UPDATE  m_course SET co_name = @co_name  WHERE courseid = @courseid AND gakkaid = @gakkaid "
+            cmd1.ExecuteNonQuery()
 
         Else
             cmr1.Close()
             Dim strSql As String
             strSql = "INSERT INTO m_course (courseid,gakkaid,co_name) " &
                  "VALUES (@courseid, @gakkaid, @co_name)"
-            cmd3.CommandText = strSql
+            cmd1.CommandText = strSql
 
             Try
 
                 '実際にデータベースサーバーへ命令を送って、データの追加を実行
-                cmd3.ExecuteNonQuery()
+                cmd1.ExecuteNonQuery()
 
             Catch ex As Exception
                 MessageBox.Show("次のエラーが発生したため入力できません。" & vbCrLf & ex.Message, "データ入力")
             End Try
         End If
 
-        cmd3.Dispose()
+        cmd1.Dispose()
         cmr1.Close()
 
         ' The @gakkaid parameter added above still applies to this reload query.
-        cmd3.CommandText = ("SELECT * FROM m_course WHERE gakkaid = @gakkaid")          'SQL文
+        cmd1.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid"          'SQL文
 
         'SQLコマンドを実行するためのReaderを取得する
-        cmr1 = cmd3.ExecuteReader()
+        cmr1 = cmd1.ExecuteReader()
 
         '使用済みのCommandオブジェクトをDispose
-        cmd3.Dispose()
+        cmd1.Dispose()
 
         code = String.Empty
         ListBox1.Items.Clear()
@@ -174,7 +174,7 @@ Public Class Form1
             cmd1.Parameters.AddWithValue("@courseid", ListBox1.SelectedItem.ToString.Substring(0, 2))
             cmd1.Parameters.AddWithValue("@gakkaid", gakkaid)
             cmd1.ExecuteNonQuery()
-            cmd1.CommandText = ("SELECT * FROM m_course WHERE gakkaid = @gakkaid")          'SQL文
+            cmd1.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid"          'SQL文
 
             'SQLコマンドを実行するためのReaderを取得する
             Dim Reader1 As SqlDataReader = cmd1.ExecuteReader()
@@ -222,12 +222,10 @@ Public Class Form1
         End If
         Dim selectData As String
         selectData = ListBox1.SelectedItem.ToString
-        TextBox1.Text = (selectData.Substring(0, 2))
-        Dim selectData1 As String
-        selectData1 = ListBox1.SelectedItem.ToString
+        TextBox1.Text = selectData.Substring(0, 2)
         ' The name starts at index 4, after the two-character ID and two spaces. For example, "01
         ' Math" gives "01" and "Math".
-        TextBox2.Text = selectData1.Substring(4, Len(selectData1) - 4)
+        TextBox2.Text = selectData.Substring(4, Len(selectData) - 4)
     End Sub
 
     Private Sub Form1_Closed(sender As Object, e As EventArgs) Handles Me.Closed
@@ -248,7 +246,7 @@ Public Class Form1
 
         Dim cmd1 As SqlCommand           'SQLコマンドを生成する
         cmd1 = Cn.CreateCommand
-        cmd1.CommandText = ("SELECT * FROM m_course WHERE gakkaid = @gakkaid")          'SQL文
+        cmd1.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid"          'SQL文
         cmd1.Parameters.AddWithValue("@gakkaid", gakkaid)
 
         'SQLコマンドを実行するためのReaderを取得する

@@ -21,7 +21,7 @@ namespace DBバックアップ_リストア
 
         private void Button1_Click(object sender, EventArgs e)
         {
-            int j;
+            DialogResult result;
             string strBAFILE;
 
             DateTime Time = DateTime.Now;
@@ -31,14 +31,14 @@ namespace DBバックアップ_リストア
             SaveFileDialog1.FileName = Module1.DB_Name + "_" + Strings.Format(Time, "yyyy年MM月dd日HH時mm分ss秒") + ".bak";
 
             // ダイアログボックスの表示
-            j = (int)SaveFileDialog1.ShowDialog();
+            result = SaveFileDialog1.ShowDialog();
 
             // The file name is read whatever the dialog result is, but it is only used when the
             // user pressed Save.
             strBAFILE = SaveFileDialog1.FileName;
 
             // 「保存」ボタンが押された場合
-            if (j == (int)DialogResult.OK)
+            if (result == DialogResult.OK)
             {
                 // Cn is one shared connection. The finally block closes it on both paths, and
                 // closing an already closed SqlConnection does nothing.
@@ -90,16 +90,16 @@ namespace DBバックアップ_リストア
 
         private void Button2_Click(object sender, EventArgs e)
         {
-            int j;
+            DialogResult result;
             string strBAFILE;
 
             // ダイアログボックスの表示
-            j = (int)OpenFileDialog1.ShowDialog();
+            result = OpenFileDialog1.ShowDialog();
 
             strBAFILE = OpenFileDialog1.FileName;
 
             // 「開く」ボタンが押された場合
-            if (j == (int)DialogResult.OK)
+            if (result == DialogResult.OK)
             {
                 try
                 {
@@ -179,7 +179,7 @@ namespace DBバックアップ_リストア
             Cmd.Dispose();
 
             // Each spid gets its own KILL statement on the same connection.
-            for (int i = 0, loopTo = TBL.Rows.Count - 1; i <= loopTo; i++)
+            for (int i = 0; i <= TBL.Rows.Count - 1; i++)
             {
                 // プロセスKillSQL文に格納
                 string processString = "KILL " + TBL.Rows[i][0];

@@ -15,7 +15,7 @@ namespace DBバックアップ_リストア
     {
 
         // DB接続用コネクションオブジェクト
-        public static System.Data.SqlClient.SqlConnection Cn = new System.Data.SqlClient.SqlConnection();
+        public static SqlConnection Cn = new SqlConnection();
 
         public static string DB_Cnnect;
 
@@ -27,7 +27,7 @@ namespace DBバックアップ_リストア
         public static string EC_password(string sourceString, string password)
         {
             // AES暗号化サービスプロバイダーのオブジェクトを作成
-            var aes = new System.Security.Cryptography.RijndaelManaged();
+            var aes = new RijndaelManaged();
             // 鍵となるバイト配列
             byte[] key = new byte[1];
             // 初期化ベクタ
@@ -44,7 +44,7 @@ namespace DBバックアップ_リストア
 
 
             // 暗号化
-            byte[] sourceBytes = System.Text.Encoding.UTF8.GetBytes(sourceString);
+            byte[] sourceBytes = Encoding.UTF8.GetBytes(sourceString);
             var encryptor = aes.CreateEncryptor();
             // Default PKCS7 padding rounds the output up to whole 16-byte blocks. For example, a
             // 5-byte password becomes 16 bytes, which is 24 Base64 characters.
@@ -63,7 +63,7 @@ namespace DBバックアップ_リストア
         public static string DC_password(string sourceString, string password)
         {
             // AES暗号化サービスプロバイダーのオブジェクトを作成
-            var aes = new System.Security.Cryptography.RijndaelManaged();
+            var aes = new RijndaelManaged();
             // 鍵となるバイト配列
             byte[] key = new byte[1];
             // 初期化ベクタ
@@ -87,7 +87,7 @@ namespace DBバックアップ_リストア
             decryptor.Dispose();
 
             // バイト配列から文字列へ
-            return System.Text.Encoding.UTF8.GetString(decryptedBytes);
+            return Encoding.UTF8.GetString(decryptedBytes);
         }
 
         /// <summary>
@@ -97,10 +97,10 @@ namespace DBバックアップ_リストア
         private static void GenerateKeyFromPassword(string password, int keySize, ref byte[] key, int blockSize, ref byte[] iv)
         {
             // saltは適当に決める。長さは8バイト以上にすること
-            byte[] salt = System.Text.Encoding.UTF8.GetBytes("saltは必ず8バイト以上");
+            byte[] salt = Encoding.UTF8.GetBytes("saltは必ず8バイト以上");
 
             // パスワードから共通鍵を生成する
-            var deriveBytes = new System.Security.Cryptography.Rfc2898DeriveBytes(password, salt);
+            var deriveBytes = new Rfc2898DeriveBytes(password, salt);
 
             // 1000回の処理を明示的に指定する
             deriveBytes.IterationCount = 1000;

@@ -17,8 +17,8 @@ Public Class Form1
             '学生管理システムのレジストリキーを開く
             reg = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             '接続文字列とパスワードをレジストリから読み込む
-            DB_Cnnect = DirectCast(reg.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = reg.GetValue("SQL_CN")
+            DB_Password = DC_password(reg.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
             reg.Close()
 
@@ -251,7 +251,7 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim otem As ListViewItem
+        Dim item As ListViewItem
         Dim index As Integer
 
         ListView1.Items.Clear()
@@ -302,11 +302,11 @@ Public Class Form1
         ' A student with no matching curriculum rows still yields one row here, with every column
         ' empty.
         Do While dr.Read
-            otem = ListView1.Items.Add(dr("kamokuid").ToString, index)
-            otem.SubItems.Add(dr("k_name").ToString)
-            otem.SubItems.Add(dr("tensu").ToString)
-            otem.SubItems.Add(dr("r_gakunen").ToString)
-            otem.SubItems.Add(dr("r_kubun").ToString)
+            item = ListView1.Items.Add(dr("kamokuid").ToString, index)
+            item.SubItems.Add(dr("k_name").ToString)
+            item.SubItems.Add(dr("tensu").ToString)
+            item.SubItems.Add(dr("r_gakunen").ToString)
+            item.SubItems.Add(dr("r_kubun").ToString)
             index = index + 1
         Loop
         dr.Close()
@@ -363,8 +363,8 @@ Public Class Form1
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim cmd As SqlCommand
-        Dim val As Integer
-        Dim reval As Integer
+        Dim t_tensu As Integer
+        Dim t_gakunen As Integer
 
         'データ入力
         cmd = Cn.CreateCommand
@@ -384,8 +384,8 @@ Public Class Form1
             If Not ListView1.Items(i).SubItems(2).Text = "" Then
                 ' Conversion runs after this row's delete. Scores in the list are whole numbers
                 ' (TextBox1_Validated), so it does not throw.
-                val = CType(ListView1.Items(i).SubItems(2).Text, Integer)
-                reval = CType(ListView1.Items(i).SubItems(3).Text, Integer)
+                t_tensu = CType(ListView1.Items(i).SubItems(2).Text, Integer)
+                t_gakunen = CType(ListView1.Items(i).SubItems(3).Text, Integer)
                 '入力がある場合はデータ再登録
                 cmd.Parameters.Clear()
                 cmd.CommandText = "INSERT INTO m_seiseki (gakuid,kamokuid,r_kubun,r_gakunen,tensu) VALUES " _
@@ -393,8 +393,8 @@ Public Class Form1
                 cmd.Parameters.AddWithValue("@gakuid", ListView2.SelectedItems(0).SubItems(1).Text)
                 cmd.Parameters.AddWithValue("@kamokuid", ListView1.Items(i).SubItems(0).Text)
                 cmd.Parameters.AddWithValue("@r_kubun", ListView1.Items(i).SubItems(4).Text)
-                cmd.Parameters.AddWithValue("@r_gakunen", reval)
-                cmd.Parameters.AddWithValue("@tensu", val)
+                cmd.Parameters.AddWithValue("@r_gakunen", t_gakunen)
+                cmd.Parameters.AddWithValue("@tensu", t_tensu)
 
                 cmd.ExecuteNonQuery()
             End If
@@ -436,13 +436,13 @@ Public Class Form1
     ''' </summary>
     Private Sub SetTensu()
 
-        Dim myWid As Integer
-        Dim myHit As Integer
+        Dim myWidth As Integer
+        Dim myHeight As Integer
         Dim x As Integer
 
         ' Size comes from the score sub-item's bounds.
-        myWid = ListView1.SelectedItems(0).SubItems(2).Bounds.Width
-        myHit = ListView1.SelectedItems(0).SubItems(2).Bounds.Height
+        myWidth = ListView1.SelectedItems(0).SubItems(2).Bounds.Width
+        myHeight = ListView1.SelectedItems(0).SubItems(2).Bounds.Height
         x = 0
         ' Left offset is the summed width of columns 0 and 1, e.g. 50 + 220 = 270 at the default
         ' widths. Resized columns change it.
@@ -453,8 +453,8 @@ Public Class Form1
         'アイテムの値をコピー
         TextBox1.Visible = True
         TextBox1.Text = ListView1.SelectedItems(0).SubItems(2).Text
-        TextBox1.Width = myWid
-        TextBox1.Height = myHit
+        TextBox1.Width = myWidth
+        TextBox1.Height = myHeight
 
         ' Position is relative to ListView1, so the list's own offset on the form is added.
         TextBox1.Top = ListView1.SelectedItems(0).Position.Y + ListView1.Top

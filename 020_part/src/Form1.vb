@@ -16,16 +16,16 @@ Public Class Form1
                            Handles MyBase.Load
         Try
             'レジストリーから接続状態の取得
-            Dim R As RegistryKey
+            Dim regkey As RegistryKey
             ' OpenSubKey returns Nothing when the key is absent, so the GetValue call then throws
             ' and the Catch disables the edit buttons.
-            R = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = CType(R.GetValue("SQL_CN"), String)
+            regkey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
+            DB_Cnnect = regkey.GetValue("SQL_CN")
             'レジストリーから復号化パスワードを取得
-            DB_Password = DC_password(CType(R.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             'パスワードを接続文字列に格納
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
-            R.Close()
+            regkey.Close()
             'SQLデータベース接続
             Cn.ConnectionString = DB_Cnnect
             ' Cn stays open for the life of the form and is closed in Form1_Closed.
@@ -37,13 +37,13 @@ Public Class Form1
             Dim Rd As SqlDataReader = Cm.ExecuteReader()
             Cm.Dispose()
             ' リストボックスへの表示
-            Dim S As String = String.Empty       '文字列
+            Dim line As String = String.Empty       '文字列
             ListBox1.Items.Clear()
             Do Until Rd.Read() = False
-                S = ""
-                S = S & Rd("todoufukenid").ToString & "  "
-                S = S & Rd("to_name").ToString
-                ListBox1.Items.Add(S)
+                line = ""
+                line = line & Rd("todoufukenid").ToString & "  "
+                line = line & Rd("to_name").ToString
+                ListBox1.Items.Add(line)
             Loop
             ' Setting SelectedIndex can raise SelectedIndexChanged, which turns Button2 on, so
             ' Button2 is disabled only after it.
@@ -104,13 +104,13 @@ Public Class Form1
         Rd = Cm.ExecuteReader()
         Cm.Dispose()
 
-        Dim zz As String = String.Empty       '文字列
+        Dim line As String = String.Empty       '文字列
         ListBox1.Items.Clear()
         Do Until Rd.Read() = False
-            zz = ""
-            zz = zz & Rd("todoufukenid").ToString & "  "
-            zz = zz & Rd("to_name").ToString
-            ListBox1.Items.Add(zz)
+            line = ""
+            line = line & Rd("todoufukenid").ToString & "  "
+            line = line & Rd("to_name").ToString
+            ListBox1.Items.Add(line)
         Loop
         ListBox1.SelectedIndex = -1
         Rd.Close()
@@ -132,13 +132,13 @@ Public Class Form1
             Dim Rd As SqlDataReader = Cm.ExecuteReader()
             Cm.Dispose()
 
-            Dim zz As String = String.Empty
+            Dim line As String = String.Empty
             ListBox1.Items.Clear()
             Do Until Rd.Read() = False
-                zz = ""
-                zz = zz & Rd("todoufukenid").ToString & "  "
-                zz = zz & Rd("to_name").ToString
-                ListBox1.Items.Add(zz)
+                line = ""
+                line = line & Rd("todoufukenid").ToString & "  "
+                line = line & Rd("to_name").ToString
+                ListBox1.Items.Add(line)
             Loop
             ListBox1.SelectedIndex = -1
             Rd.Close()
@@ -155,12 +155,11 @@ Public Class Form1
         Button2.Enabled = Me.Enabled
         ' 一覧リストよりデータをテキスト入力ボックスに保存
         If ListBox1.SelectedIndex <> -1 Then
-            Dim X As String = ListBox1.SelectedItem.ToString
+            Dim line As String = ListBox1.SelectedItem.ToString
             ' Items are "ID  name" with two spaces. For example, "13  東京都" gives ID "13", and the
             ' name starts at index 4.
-            TextBox1.Text = X.Substring(0, 2)
-            Dim Y As String = ListBox1.SelectedItem.ToString
-            TextBox2.Text = Y.Substring(4, Len(Y) - 4)
+            TextBox1.Text = line.Substring(0, 2)
+            TextBox2.Text = line.Substring(4, Len(line) - 4)
         End If
     End Sub
 
@@ -169,14 +168,14 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim DR As DialogResult
-        DR = OpenFileDialog1.ShowDialog
+        Dim result As DialogResult
+        result = OpenFileDialog1.ShowDialog
         Dim filename As String = OpenFileDialog1.FileName
 
-        If DR = Windows.Forms.DialogResult.OK Then
+        If result = Windows.Forms.DialogResult.OK Then
             Dim sr As StreamReader = Nothing
             Dim buf As String()
-            Dim zz As String = String.Empty
+            Dim line As String = String.Empty
             Dim mrec As Integer
             Try
                 'テキストファイルの読込。Encoding指定はテキストファイルの文字コード
@@ -226,10 +225,10 @@ Public Class Form1
                 ' リストボックスへの表示
                 ListBox1.Items.Clear()
                 Do Until Rd2.Read() = False
-                    zz = ""
-                    zz = zz & Rd2("todoufukenid").ToString & "  "
-                    zz = zz & Rd2("to_name").ToString
-                    ListBox1.Items.Add(zz)
+                    line = ""
+                    line = line & Rd2("todoufukenid").ToString & "  "
+                    line = line & Rd2("to_name").ToString
+                    ListBox1.Items.Add(line)
                 Loop
                 ListBox1.SelectedIndex = -1
                 Rd2.Close()

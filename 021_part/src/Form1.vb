@@ -156,22 +156,22 @@ Public Class Form1
             gakkaid = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
 
             'コース取得
-            Dim Cmd_ As SqlClient.SqlCommand
-            Dim Dr_ As SqlClient.SqlDataReader
+            Dim Cmd As SqlClient.SqlCommand
+            Dim Dr As SqlClient.SqlDataReader
             Dim course_count As Integer = 0
-            Cmd_ = Cn.CreateCommand
-            Cmd_.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid"
-            Cmd_.Parameters.AddWithValue("@gakkaid", gakkaid)
-            Dr_ = Cmd_.ExecuteReader()
-            Cmd_.Dispose()
+            Cmd = Cn.CreateCommand
+            Cmd.CommandText = "SELECT * FROM m_course WHERE gakkaid = @gakkaid"
+            Cmd.Parameters.AddWithValue("@gakkaid", gakkaid)
+            Dr = Cmd.ExecuteReader()
+            Cmd.Dispose()
             ComboBox10.Items.Clear()
-            Do While Dr_.Read()
-                ComboBox10.Items.Add(New ComboItem(Dr_("co_name").ToString, Dr_("courseid").ToString))
+            Do While Dr.Read()
+                ComboBox10.Items.Add(New ComboItem(Dr("co_name").ToString, Dr("courseid").ToString))
                 course_count += 1
 
             Loop
 
-            Dr_.Close()
+            Dr.Close()
 
             ' A department with no courses gets one blank item with code "00", selected at once,
             ' so the class step can go on and the queries filter on courseid "00".
@@ -227,34 +227,34 @@ Public Class Form1
             ListView1.Items.Clear()
 
             '対象学生いるかみる
-            Dim Cmd_ As SqlClient.SqlCommand
-            Dim Dr_ As SqlClient.SqlDataReader
+            Dim CheckCmd As SqlClient.SqlCommand
+            Dim CheckDr As SqlClient.SqlDataReader
 
-            Cmd_ = Cn.CreateCommand
+            CheckCmd = Cn.CreateCommand
             ' This checks that at least one enrolled, not yet graduated student matches. It joins
             ' t_risyuu so a student counts only if the subject is in their study plan.
-            Cmd_.CommandText = "SELECT * FROM m_gakusei " &
+            CheckCmd.CommandText = "SELECT * FROM m_gakusei " &
                                "LEFT JOIN t_risyuu ON m_gakusei.risyu_p_id = t_risyuu.risyu_p_id " &
                                " WHERE m_gakusei.risyu_p_id = @risyu_p_id AND   t_risyuu.kamokuid = @kamokuid AND   m_gakusei.gakkaid = @gakkaid" &
                                " AND   m_gakusei.courseid = @courseid AND   m_gakusei.gakunen = @gakunen AND   m_gakusei.classid = @classid" &
                                " AND   m_gakusei.sotsuid = 0 "
-            Cmd_.Parameters.AddWithValue("@risyu_p_id", risyu_p_id)
-            Cmd_.Parameters.AddWithValue("@kamokuid", kamokuid)
-            Cmd_.Parameters.AddWithValue("@gakkaid", gakkaid)
-            Cmd_.Parameters.AddWithValue("@courseid", courseid)
-            Cmd_.Parameters.AddWithValue("@gakunen", gakunen)
-            Cmd_.Parameters.AddWithValue("@classid", classid)
+            CheckCmd.Parameters.AddWithValue("@risyu_p_id", risyu_p_id)
+            CheckCmd.Parameters.AddWithValue("@kamokuid", kamokuid)
+            CheckCmd.Parameters.AddWithValue("@gakkaid", gakkaid)
+            CheckCmd.Parameters.AddWithValue("@courseid", courseid)
+            CheckCmd.Parameters.AddWithValue("@gakunen", gakunen)
+            CheckCmd.Parameters.AddWithValue("@classid", classid)
 
-            Dr_ = Cmd_.ExecuteReader
+            CheckDr = CheckCmd.ExecuteReader
             ' With no match, the handler ends with the list empty and Button1 still disabled from
             ' above.
-            If Dr_.Read() Then
+            If CheckDr.Read() Then
                 'あり
-                Dr_.Close()
+                CheckDr.Close()
             Else
                 'なし
-                Cmd_.Dispose()
-                Dr_.Close()
+                CheckCmd.Dispose()
+                CheckDr.Close()
                 Exit Sub
             End If
 

@@ -33,8 +33,8 @@ Public Class Form1
             Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             ' If the key is missing, rk is Nothing and this line throws. The Catch below shows the
             ' message and leaves Button1 disabled.
-            DB_Cnnect = DirectCast(rk.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(rk.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = rk.GetValue("SQL_CN")
+            DB_Password = DC_password(rk.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder token, and the password stored
             ' separately is substituted for it here.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -99,7 +99,7 @@ Public Class Form1
             ' so far. A later line overrides an earlier one.
             sr = New System.IO.StreamReader(PatternFileName, System.Text.Encoding.Default)
             Do While sr.EndOfStream = False
-                sline = sr.ReadLine.Split(CChar(","))
+                sline = sr.ReadLine.Split(","c)
                 ' The fields are threshold and label pairs from the top row down, and must stay in
                 ' the same order as the write in Form1_Closed.
                 TextBox1.Text = sline(0)
@@ -221,8 +221,8 @@ Public Class Form1
         MyCourseid = DirectCast(ComboBox10.SelectedItem, ComboItem).ItemCode
         Dim MyGakunen As String = String.Empty
         MyGakunen = DirectCast(ComboBox4.SelectedItem, ComboItem).ItemCode
-        Dim MyClasssid As String = String.Empty
-        MyClasssid = DirectCast(ComboBox5.SelectedItem, ComboItem).ItemCode
+        Dim MyClassid As String = String.Empty
+        MyClassid = DirectCast(ComboBox5.SelectedItem, ComboItem).ItemCode
 
         ListView2.Items.Clear() 'クリア
         '該当学生がいるか確認
@@ -237,7 +237,7 @@ Public Class Form1
         sqlcm.Parameters.AddWithValue("@gakkaid", MyGakkaid)
         sqlcm.Parameters.AddWithValue("@courseid", MyCourseid)
         sqlcm.Parameters.AddWithValue("@gakunen", MyGakunen)
-        sqlcm.Parameters.AddWithValue("@classid", MyClasssid)
+        sqlcm.Parameters.AddWithValue("@classid", MyClassid)
 
         Dim sqldr As SqlDataReader = sqlcm.ExecuteReader()
         ' This query only tests whether any student matches. With none, the list stays empty and
@@ -263,7 +263,7 @@ Public Class Form1
         sqlcm.Parameters.AddWithValue("@gakkaid", MyGakkaid)
         sqlcm.Parameters.AddWithValue("@courseid", MyCourseid)
         sqlcm.Parameters.AddWithValue("@gakunen", MyGakunen)
-        sqlcm.Parameters.AddWithValue("@classid", MyClasssid)
+        sqlcm.Parameters.AddWithValue("@classid", MyClassid)
         sqldr = sqlcm.ExecuteReader
         sqlcm.Dispose()
 
@@ -291,22 +291,22 @@ Public Class Form1
             CheckBox1.Checked = False
             '選択値()
             Dim sqlcm As SqlCommand = Cn.CreateCommand
-            Dim SqlCommand As String
-            SqlCommand = "SELECT m_gakusei.gakuid, m_gakusei.name, m_kamoku.k_name, m_seiseki.tensu, m_seiseki.r_gakunen"
-            SqlCommand = SqlCommand & " FROM m_gakusei"
-            SqlCommand = SqlCommand & " INNER JOIN m_seiseki ON m_gakusei.gakuid = m_seiseki.gakuid"
-            SqlCommand = SqlCommand & " INNER JOIN m_kamoku  ON m_seiseki.kamokuid = m_kamoku.kamokuid "
-            SqlCommand = SqlCommand & " WHERE m_gakusei.gakuid = @gakuid"
+            Dim sql As String
+            sql = "SELECT m_gakusei.gakuid, m_gakusei.name, m_kamoku.k_name, m_seiseki.tensu, m_seiseki.r_gakunen"
+            sql = sql & " FROM m_gakusei"
+            sql = sql & " INNER JOIN m_seiseki ON m_gakusei.gakuid = m_seiseki.gakuid"
+            sql = sql & " INNER JOIN m_kamoku  ON m_seiseki.kamokuid = m_kamoku.kamokuid "
+            sql = sql & " WHERE m_gakusei.gakuid = @gakuid"
             ' Negative scores are left out of the report.
-            SqlCommand = SqlCommand & " AND   m_seiseki.tensu >=  0 "
+            sql = sql & " AND   m_seiseki.tensu >=  0 "
             sqlcm.Parameters.AddWithValue("@gakuid", MyGakuid)
             ' The blank year entry has empty Text, so no r_gakunen filter is added and every year
             ' is reported.
             If ComboBox1.Text <> "" Then
-                SqlCommand = SqlCommand & " AND m_seiseki.r_gakunen = @r_gakunen"
+                sql = sql & " AND m_seiseki.r_gakunen = @r_gakunen"
                 sqlcm.Parameters.AddWithValue("@r_gakunen", ComboBox1.Text)
             End If
-            sqlcm.CommandText = SqlCommand
+            sqlcm.CommandText = sql
             Dim sqldr As SqlDataReader = sqlcm.ExecuteReader
             sqlcm.Dispose()
 
@@ -371,35 +371,35 @@ Public Class Form1
         MyCourseid = DirectCast(ComboBox10.SelectedItem, ComboItem).ItemCode
         Dim MyGakunen As String = String.Empty
         MyGakunen = DirectCast(ComboBox4.SelectedItem, ComboItem).ItemCode
-        Dim MyClasssid As String = String.Empty
-        MyClasssid = DirectCast(ComboBox5.SelectedItem, ComboItem).ItemCode
+        Dim MyClassid As String = String.Empty
+        MyClassid = DirectCast(ComboBox5.SelectedItem, ComboItem).ItemCode
 
         Dim sqlcm As SqlCommand = Cn.CreateCommand
-        Dim SqlCommand As String
+        Dim sql As String
 
-        SqlCommand = "SELECT m_gakusei.gakuid,m_gakusei.syu_no, m_gakusei.name, m_seiseki.kamokuid "
-        SqlCommand = SqlCommand & ",m_kamoku.k_name, m_seiseki.tensu, m_seiseki.r_gakunen "
-        SqlCommand = SqlCommand & " FROM m_gakusei "
-        SqlCommand = SqlCommand & " INNER JOIN m_seiseki ON m_gakusei.gakuid = m_seiseki.gakuid "
-        SqlCommand = SqlCommand & " INNER JOIN m_kamoku  ON m_seiseki.kamokuid = m_kamoku.kamokuid "
-        SqlCommand = SqlCommand & " WHERE m_gakusei.gakkaid = @gakkaid"
-        SqlCommand = SqlCommand & " AND   m_gakusei.courseid = @courseid"
-        SqlCommand = SqlCommand & " AND   m_gakusei.gakunen = @gakunen"
-        SqlCommand = SqlCommand & " AND   m_gakusei.classid = @classid"
-        SqlCommand = SqlCommand & " AND   m_gakusei.sotsuid = 0 "
-        SqlCommand = SqlCommand & " AND   m_seiseki.tensu >=  0 "
+        sql = "SELECT m_gakusei.gakuid,m_gakusei.syu_no, m_gakusei.name, m_seiseki.kamokuid "
+        sql = sql & ",m_kamoku.k_name, m_seiseki.tensu, m_seiseki.r_gakunen "
+        sql = sql & " FROM m_gakusei "
+        sql = sql & " INNER JOIN m_seiseki ON m_gakusei.gakuid = m_seiseki.gakuid "
+        sql = sql & " INNER JOIN m_kamoku  ON m_seiseki.kamokuid = m_kamoku.kamokuid "
+        sql = sql & " WHERE m_gakusei.gakkaid = @gakkaid"
+        sql = sql & " AND   m_gakusei.courseid = @courseid"
+        sql = sql & " AND   m_gakusei.gakunen = @gakunen"
+        sql = sql & " AND   m_gakusei.classid = @classid"
+        sql = sql & " AND   m_gakusei.sotsuid = 0 "
+        sql = sql & " AND   m_seiseki.tensu >=  0 "
         sqlcm.Parameters.AddWithValue("@gakkaid", MyGakkaid)
         sqlcm.Parameters.AddWithValue("@courseid", MyCourseid)
         sqlcm.Parameters.AddWithValue("@gakunen", MyGakunen)
-        sqlcm.Parameters.AddWithValue("@classid", MyClasssid)
+        sqlcm.Parameters.AddWithValue("@classid", MyClassid)
         If ComboBox1.Text <> "" Then
-            SqlCommand = SqlCommand & " AND m_seiseki.r_gakunen = @r_gakunen"
+            sql = sql & " AND m_seiseki.r_gakunen = @r_gakunen"
             sqlcm.Parameters.AddWithValue("@r_gakunen", ComboBox1.Text)
         End If
         ' Sorting by student keeps each student's rows together, which the page break in PrintPage
         ' depends on. kamokuid orders the subjects within a student.
-        SqlCommand = SqlCommand & " ORDER BY syu_no, gakuid, kamokuid "
-        sqlcm.CommandText = SqlCommand
+        sql = sql & " ORDER BY syu_no, gakuid, kamokuid "
+        sqlcm.CommandText = sql
         Dim sqldr As SqlDataReader = sqlcm.ExecuteReader
         sqlcm.Dispose()
 
@@ -489,22 +489,22 @@ Public Class Form1
         Dim YsenEnd As Integer   '縦線終了位置
         Dim LineCnt As Integer  '行カウント
         'フォントの定義
-        Dim g12mincho As New System.Drawing.Font("ＭＳ Ｐゴシック", 10)
-        Dim g10mincho As New System.Drawing.Font("ＭＳ Ｐゴシック", 8)
+        Dim titleFont As New System.Drawing.Font("ＭＳ Ｐゴシック", 10)
+        Dim rowFont As New System.Drawing.Font("ＭＳ Ｐゴシック", 8)
         '印刷可能領域の左位置（※ｘは無視、yのみ設定可）
         Dim Left_X As Integer
         Left_X = e.MarginBounds.Left
         x1 = Left_X + 50
         y1 = e.MarginBounds.Top
         '１行の高さ
-        hei = g12mincho.GetHeight(e.Graphics)
+        hei = titleFont.GetHeight(e.Graphics)
         '印刷可能領域の上位置（※yは無視、ｘのみ設定可）
-        e.Graphics.DrawString("成　績　表", g12mincho, Brushes.Black, 400, y1) 'タイトル
-        e.Graphics.DrawString(ComboBox3.Text & "　" & ComboBox10.Text, g12mincho, Brushes.Black, x1, y1 + hei * 2) '学科・コース印刷
-        e.Graphics.DrawString("学生番号：" & DB(printStartNUM).Gakuid, g12mincho, Brushes.Black, x1, y1 + hei * 3) '学生番号印刷
-        e.Graphics.DrawString("学生氏名：" & DB(printStartNUM).Name, g12mincho, Brushes.Black, x1 + 150, y1 + hei * 3) '学生氏名印刷
+        e.Graphics.DrawString("成　績　表", titleFont, Brushes.Black, 400, y1) 'タイトル
+        e.Graphics.DrawString(ComboBox3.Text & "　" & ComboBox10.Text, titleFont, Brushes.Black, x1, y1 + hei * 2) '学科・コース印刷
+        e.Graphics.DrawString("学生番号：" & DB(printStartNUM).Gakuid, titleFont, Brushes.Black, x1, y1 + hei * 3) '学生番号印刷
+        e.Graphics.DrawString("学生氏名：" & DB(printStartNUM).Name, titleFont, Brushes.Black, x1 + 150, y1 + hei * 3) '学生氏名印刷
         ' The header font is not used after this point.
-        g12mincho.Dispose()
+        titleFont.Dispose()
         n = 5
 
         'リスト部分の印刷
@@ -515,7 +515,7 @@ Public Class Form1
 
 
         ' From here on, row height follows the smaller body font.
-        hei = g10mincho.GetHeight(e.Graphics)
+        hei = rowFont.GetHeight(e.Graphics)
         ' Each block is subject 250, score 30, rating 30 and year 30 wide. The right block starts
         ' 30 past the year column, so x52 = x11 + 680 page units.
         x11 = x1
@@ -552,15 +552,15 @@ Public Class Form1
         e.Graphics.DrawLine(Pens.Black, x52, YsenStart, x52, YsenEnd)
 
         yy = CInt(y1 + hei * n)
-        e.Graphics.DrawString("科目名", g10mincho, Brushes.Black, x11, yy)
-        e.Graphics.DrawString("点数", g10mincho, Brushes.Black, x21, yy)
-        e.Graphics.DrawString("判定", g10mincho, Brushes.Black, x31, yy)
-        e.Graphics.DrawString("学年", g10mincho, Brushes.Black, x41, yy)
+        e.Graphics.DrawString("科目名", rowFont, Brushes.Black, x11, yy)
+        e.Graphics.DrawString("点数", rowFont, Brushes.Black, x21, yy)
+        e.Graphics.DrawString("判定", rowFont, Brushes.Black, x31, yy)
+        e.Graphics.DrawString("学年", rowFont, Brushes.Black, x41, yy)
 
-        e.Graphics.DrawString("科目名", g10mincho, Brushes.Black, x12, yy)
-        e.Graphics.DrawString("点数", g10mincho, Brushes.Black, x22, yy)
-        e.Graphics.DrawString("判定", g10mincho, Brushes.Black, x32, yy)
-        e.Graphics.DrawString("学年", g10mincho, Brushes.Black, x42, yy)
+        e.Graphics.DrawString("科目名", rowFont, Brushes.Black, x12, yy)
+        e.Graphics.DrawString("点数", rowFont, Brushes.Black, x22, yy)
+        e.Graphics.DrawString("判定", rowFont, Brushes.Black, x32, yy)
+        e.Graphics.DrawString("学年", rowFont, Brushes.Black, x42, yy)
 
         n = 6 '行
         For T_col = printStartNUM To DBcount - 1
@@ -573,15 +573,15 @@ Public Class Form1
             ' The extra 1 puts the text just below the rule above the row.
             yy = CInt(y1 + hei * n + 1)
             If LineCnt < DB_LINE Then
-                e.Graphics.DrawString(DB(T_col).K_Name, g10mincho, Brushes.Black, x11, yy)
-                e.Graphics.DrawString(DB(T_col).Tensu, g10mincho, Brushes.Black, x21, yy)
-                e.Graphics.DrawString(DB(T_col).Handan, g10mincho, Brushes.Black, x31, yy)
-                e.Graphics.DrawString(DB(T_col).gakunen, g10mincho, Brushes.Black, x41, yy)
+                e.Graphics.DrawString(DB(T_col).K_Name, rowFont, Brushes.Black, x11, yy)
+                e.Graphics.DrawString(DB(T_col).Tensu, rowFont, Brushes.Black, x21, yy)
+                e.Graphics.DrawString(DB(T_col).Handan, rowFont, Brushes.Black, x31, yy)
+                e.Graphics.DrawString(DB(T_col).gakunen, rowFont, Brushes.Black, x41, yy)
             Else
-                e.Graphics.DrawString(DB(T_col).K_Name, g10mincho, Brushes.Black, x12, yy)
-                e.Graphics.DrawString(DB(T_col).Tensu, g10mincho, Brushes.Black, x22, yy)
-                e.Graphics.DrawString(DB(T_col).Handan, g10mincho, Brushes.Black, x32, yy)
-                e.Graphics.DrawString(DB(T_col).gakunen, g10mincho, Brushes.Black, x42, yy)
+                e.Graphics.DrawString(DB(T_col).K_Name, rowFont, Brushes.Black, x12, yy)
+                e.Graphics.DrawString(DB(T_col).Tensu, rowFont, Brushes.Black, x22, yy)
+                e.Graphics.DrawString(DB(T_col).Handan, rowFont, Brushes.Black, x32, yy)
+                e.Graphics.DrawString(DB(T_col).gakunen, rowFont, Brushes.Black, x42, yy)
             End If
             n += 1
             printStartNUM += 1 '印字位置へ　+1
@@ -591,14 +591,14 @@ Public Class Form1
             If T_col <> DBcount - 1 Then '最終行
                 If DB(T_col).Gakuid <> DB(T_col + 1).Gakuid Then '学生番号が異なる
                     e.HasMorePages = True
-                    g10mincho.Dispose()
+                    rowFont.Dispose()
                     Exit Sub
                 Else
                     ' 170 is two blocks of DB_LINE rows. A student with more rows carries on to
                     ' the next page, under a header for the same student.
-                    If LineCnt = 170 Then '改頁のため
+                    If LineCnt = DB_LINE * 2 Then '改頁のため
                         e.HasMorePages = True
-                        g10mincho.Dispose()
+                        rowFont.Dispose()
                         Exit Sub
                     End If
                 End If
@@ -606,35 +606,35 @@ Public Class Form1
 
         Next
 
-        g10mincho.Dispose()
+        rowFont.Dispose()
         e.HasMorePages = False
         printStartNUM = 0 '印字開始位置
     End Sub
 
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Only digits and backspace get through, and other keys are swallowed.
-        If (CStr(e.KeyChar) < "0" Or CStr(e.KeyChar) > "9") AndAlso e.KeyChar <> vbBack Then
+        If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso e.KeyChar <> vbBack Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub TextBox4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox4.KeyPress
-        If (CStr(e.KeyChar) < "0" Or CStr(e.KeyChar) > "9") AndAlso e.KeyChar <> vbBack Then
+        If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso e.KeyChar <> vbBack Then
             e.Handled = True
         End If
     End Sub
     Private Sub TextBox6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox6.KeyPress
-        If (CStr(e.KeyChar) < "0" Or CStr(e.KeyChar) > "9") AndAlso e.KeyChar <> vbBack Then
+        If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso e.KeyChar <> vbBack Then
             e.Handled = True
         End If
     End Sub
     Private Sub TextBox8_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox8.KeyPress
-        If (CStr(e.KeyChar) < "0" Or CStr(e.KeyChar) > "9") AndAlso e.KeyChar <> vbBack Then
+        If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso e.KeyChar <> vbBack Then
             e.Handled = True
         End If
     End Sub
     Private Sub TextBox10_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox10.KeyPress
-        If (CStr(e.KeyChar) < "0" Or CStr(e.KeyChar) > "9") AndAlso e.KeyChar <> vbBack Then
+        If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso e.KeyChar <> vbBack Then
             e.Handled = True
         End If
     End Sub

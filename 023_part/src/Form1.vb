@@ -44,14 +44,14 @@ Public Class Form1
             Cn.Open()
 
 
-            Dim c As SqlCommand
+            Dim cmd As SqlCommand
             Dim dr As SqlDataReader
 
 
-            c = Cn.CreateCommand
-            c.CommandText = "SELECT * FROM m_gakka"
-            dr = c.ExecuteReader
-            c.Dispose()
+            cmd = Cn.CreateCommand
+            cmd.CommandText = "SELECT * FROM m_gakka"
+            dr = cmd.ExecuteReader
+            cmd.Dispose()
 
             Do While dr.Read
 
@@ -65,9 +65,9 @@ Public Class Form1
             ComboBox3.SelectedIndex = -1
             dr.Close()
 
-            c.CommandText = "SELECT * FROM m_class"
-            dr = c.ExecuteReader
-            c.Dispose()
+            cmd.CommandText = "SELECT * FROM m_class"
+            dr = cmd.ExecuteReader
+            cmd.Dispose()
 
             Do While dr.Read
 
@@ -106,22 +106,22 @@ Public Class Form1
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         If ComboBox3.Text <> "" Then
             Dim gakkaid As String = String.Empty
-            Dim c As SqlCommand
+            Dim cmd As SqlCommand
             Dim dr As SqlDataReader
-            Dim koskosu As Integer
+            Dim courseCount As Integer
 
             gakkaid = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
 
-            koskosu = 0
+            courseCount = 0
 
-            c = Cn.CreateCommand
-            c.CommandText = "SELECT * FROM m_course " &
+            cmd = Cn.CreateCommand
+            cmd.CommandText = "SELECT * FROM m_course " &
                  "WHERE " &
                  "gakkaid = @gakkaid"
-            c.Parameters.AddWithValue("@gakkaid", gakkaid)
+            cmd.Parameters.AddWithValue("@gakkaid", gakkaid)
 
-            dr = c.ExecuteReader
-            c.Dispose()
+            dr = cmd.ExecuteReader
+            cmd.Dispose()
 
             ComboBox10.Items.Clear()
             Do While dr.Read
@@ -131,10 +131,10 @@ Public Class Form1
                         dr("courseid").ToString
                     ))
                 End With
-                koskosu = koskosu + 1
+                courseCount = courseCount + 1
             Loop
             dr.Close()
-            If koskosu = 0 Then
+            If courseCount = 0 Then
                 ' A department with no courses gets a blank item with code "00", preselected. This
                 ' lets the chain continue, and the student query then filters on courseid "00".
                 ComboBox10.Items.Add(New ComboItem("", "00"))
@@ -168,7 +168,7 @@ Public Class Form1
                         Dim courseid As String = String.Empty
                         Dim gakunen As String = String.Empty
                         Dim classid As String = String.Empty
-                        Dim c As SqlCommand
+                        Dim cmd As SqlCommand
                         Dim sql As String
                         Dim dr As SqlDataReader
                         Dim i As Integer
@@ -178,7 +178,7 @@ Public Class Form1
                         gakunen = CType(ComboBox4.SelectedItem, ComboItem).ItemCode
                         classid = CType(ComboBox5.SelectedItem, ComboItem).ItemCode
 
-                        c = Cn.CreateCommand
+                        cmd = Cn.CreateCommand
 
                         sql = "SELECT m_gakusei.gakuid,m_gakusei.syu_no, m_gakusei.name  " &
                             "FROM m_gakusei  " &
@@ -191,14 +191,14 @@ Public Class Form1
                         ' This is the order in which rows are printed on the page.
                         sql = sql & " ORDER BY syu_no, gakuid "
 
-                        c.CommandText = sql
-                        c.Parameters.AddWithValue("@gakkaid", gakkaid)
-                        c.Parameters.AddWithValue("@courseid", courseid)
-                        c.Parameters.AddWithValue("@gakunen", gakunen)
-                        c.Parameters.AddWithValue("@classid", classid)
+                        cmd.CommandText = sql
+                        cmd.Parameters.AddWithValue("@gakkaid", gakkaid)
+                        cmd.Parameters.AddWithValue("@courseid", courseid)
+                        cmd.Parameters.AddWithValue("@gakunen", gakunen)
+                        cmd.Parameters.AddWithValue("@classid", classid)
 
-                        dr = c.ExecuteReader
-                        c.Dispose()
+                        dr = cmd.ExecuteReader
+                        cmd.Dispose()
 
                         i = 0
                         Do While dr.Read

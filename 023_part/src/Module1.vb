@@ -16,15 +16,15 @@ Module Module1
     ''' </summary>
     Public Function EC_password(sourceString As String, password As String) As String
 
-        Dim c As RijndaelManaged = New RijndaelManaged()
+        Dim rijndael As RijndaelManaged = New RijndaelManaged()
         Dim key() As Byte = New Byte(0) {}
         Dim iv() As Byte = New Byte(0) {}
-        GenerateKeyFromPassword(password, c.KeySize, key, c.BlockSize, iv)
-        c.Key = key
-        c.IV = iv '必ず設定する
+        GenerateKeyFromPassword(password, rijndael.KeySize, key, rijndael.BlockSize, iv)
+        rijndael.Key = key
+        rijndael.IV = iv '必ず設定する
 
         Dim bytesPlaintext As Byte() = Encoding.UTF8.GetBytes(sourceString)
-        Dim encryptor As ICryptoTransform = c.CreateEncryptor()
+        Dim encryptor As ICryptoTransform = rijndael.CreateEncryptor()
         Dim aryCipher As Byte() = encryptor.TransformFinalBlock(bytesPlaintext,
                                                    0, bytesPlaintext.Length)
         encryptor.Dispose()
@@ -38,14 +38,14 @@ Module Module1
     ''' text.
     ''' </summary>
     Public Function DC_password(sourceString As String, password As String) As String
-        Dim c As RijndaelManaged = New RijndaelManaged()
+        Dim rijndael As RijndaelManaged = New RijndaelManaged()
         Dim key() As Byte = New Byte(0) {}
         Dim iv() As Byte = New Byte(0) {}
-        GenerateKeyFromPassword(password, c.KeySize, key, c.BlockSize, iv)
-        c.Key = key
-        c.IV = iv '必ず設定する
+        GenerateKeyFromPassword(password, rijndael.KeySize, key, rijndael.BlockSize, iv)
+        rijndael.Key = key
+        rijndael.IV = iv '必ず設定する
         Dim bytesCipher As Byte() = Convert.FromBase64String(sourceString)
-        Dim decryptor As ICryptoTransform = c.CreateDecryptor()
+        Dim decryptor As ICryptoTransform = rijndael.CreateDecryptor()
         Dim resBytes As Byte() = decryptor.TransformFinalBlock(bytesCipher,
                                                  0, bytesCipher.Length)
         decryptor.Dispose()

@@ -8,8 +8,8 @@ Public Class Form1
             Dim reg As RegistryKey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
             ' OpenSubKey returns Nothing when the key is missing, so this throws into the Catch
             ' below, which disables both buttons.
-            DB_Cnnect = CType(reg.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(CType(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = reg.GetValue("SQL_CN")
+            DB_Password = DC_password(reg.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string carries the placeholder "[**********]", which is
             ' swapped for the decrypted password only here in memory.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
@@ -287,7 +287,7 @@ Public Class Form1
         Dim nHeight As Integer
         Dim nTop As Integer
         Dim nLeft As Integer
-        Dim nSanksyou As Integer
+        Dim nOffset As Integer
 
         '幅,高さの設定
         nWidth = ListView1.SelectedItems(0).SubItems.Item(2).Bounds.Width
@@ -298,14 +298,14 @@ Public Class Form1
 
         'Left位置調整
         'テキストボックスより左をリストアイテムの幅の合計で計算する
-        nSanksyou = 0
+        nOffset = 0
         ' The score column starts after columns 0 and 1. With default widths that is 50 + 220 =
         ' 270, plus ListView1.Left 353, giving 623.
         For i As Integer = 0 To 1
-            nSanksyou = nSanksyou + ListView1.Columns(i).Width
+            nOffset = nOffset + ListView1.Columns(i).Width
         Next
 
-        nLeft = nSanksyou + ListView1.Left
+        nLeft = nOffset + ListView1.Left
 
         'テキストボックス表示
         TextBox1.Visible = True
@@ -328,12 +328,12 @@ Public Class Form1
             '宣言
             Dim Cm As SqlClient.SqlCommand
             Dim Dr As SqlClient.SqlDataReader
-            Dim KenCode, CourseCode, strWhere As String
+            Dim GakkaCode, CourseCode, strWhere As String
             Dim cnt As Integer
 
             '選択値取得(ComboItemから)
-            KenCode = String.Empty
-            KenCode = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
+            GakkaCode = String.Empty
+            GakkaCode = CType(ComboBox3.SelectedItem, ComboItem).ItemCode
             CourseCode = String.Empty
             CourseCode = CType(ComboBox10.SelectedItem, ComboItem).ItemCode
 
@@ -341,7 +341,6 @@ Public Class Form1
             ListView2.Items.Clear()
             TextBox1.Visible = False
 
-            Dim buff As String
             ' Every search carries the fixed sotsuid = 1 condition.
             strWhere = " AND   m_gakusei.sotsuid = 1 "
             '入学年度
@@ -352,13 +351,11 @@ Public Class Form1
             End If
             'カナ氏名部分一致
             If TextBox2.Text <> "" Then
-                buff = " AND   m_gakusei.furigana LIKE @furigana "
-                strWhere = strWhere + buff
+                strWhere = strWhere + " AND   m_gakusei.furigana LIKE @furigana "
             End If
             '生年月日指定完全一致
             If MaskedTextBox1.Text <> "    年  月  日" Then
-                buff = " AND  m_gakusei.seinen = @seinen "
-                strWhere = strWhere + buff
+                strWhere = strWhere + " AND  m_gakusei.seinen = @seinen "
             End If
             'ヒットチェック
             Cm = Cn.CreateCommand
@@ -366,7 +363,7 @@ Public Class Form1
                             + " WHERE m_gakusei.gakkaid = @gakkaid AND m_gakusei.courseid = @courseid " + strWhere
             ' This query only checks for a hit; on none the lists stay cleared and the register
             ' button stays disabled.
-            SetSearchParameters(Cm, KenCode, CourseCode)
+            SetSearchParameters(Cm, GakkaCode, CourseCode)
 
             Dr = Cm.ExecuteReader
 
@@ -384,7 +381,7 @@ Public Class Form1
             Cm.CommandText = "SELECT * FROM m_gakusei " _
                              + " WHERE m_gakusei.gakkaid = @gakkaid AND   m_gakusei.courseid = @courseid" + strWhere _
                              + " ORDER BY syu_no,gakuid "
-            SetSearchParameters(Cm, KenCode, CourseCode)
+            SetSearchParameters(Cm, GakkaCode, CourseCode)
             Dr = Cm.ExecuteReader
             Cm.Dispose()
 
@@ -401,8 +398,8 @@ Public Class Form1
         End If
     End Sub
     '検索条件パラメータ設定
-    Private Sub SetSearchParameters(Cm As SqlClient.SqlCommand, KenCode As String, CourseCode As String)
-        Cm.Parameters.AddWithValue("@gakkaid", KenCode)
+    Private Sub SetSearchParameters(Cm As SqlClient.SqlCommand, GakkaCode As String, CourseCode As String)
+        Cm.Parameters.AddWithValue("@gakkaid", GakkaCode)
         Cm.Parameters.AddWithValue("@courseid", CourseCode)
         If TextBox3.Text <> "" Then
             Cm.Parameters.AddWithValue("@nendo", TextBox3.Text)

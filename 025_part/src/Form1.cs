@@ -3,7 +3,6 @@ using Microsoft.VisualBasic;
 using System.Windows.Forms;
 using Microsoft.Win32;
 using System.Data.SqlClient;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace 学科マスタメンテナンス
 {
@@ -40,25 +39,25 @@ namespace 学科マスタメンテナンス
                 // データを取得する
 
                 {
-                    var withBlock = Module1.Cn.CreateCommand();
-                    withBlock.CommandText = "SELECT * FROM m_gakka";
-                    SqlDataReader dr = withBlock.ExecuteReader();
+                    var cmd = Module1.Cn.CreateCommand();
+                    cmd.CommandText = "SELECT * FROM m_gakka";
+                    SqlDataReader dr = cmd.ExecuteReader();
                     // Disposing the command leaves the reader open. The connection cannot run
                     // another command until dr.Close below.
-                    withBlock.Dispose();
+                    cmd.Dispose();
 
                     // リストボックスにデータを入れる
-                    var lin = string.Empty;
+                    var line = string.Empty;
                     ListBox1.Items.Clear();
                     while (dr.Read())
                     {
-                        lin = "";
+                        line = "";
                         // The format is the two-character ID, two spaces, then the name.
                         // ListBox1_SelectedIndexChanged cuts lines at positions 2 and 4, so both
                         // places must change together.
-                        lin = lin + dr["gakkaid"].ToString() + "  ";
-                        lin = lin + dr["g_name"].ToString();
-                        ListBox1.Items.Add(lin);
+                        line = line + dr["gakkaid"].ToString() + "  ";
+                        line = line + dr["g_name"].ToString();
+                        ListBox1.Items.Add(line);
                     }
 
                     // データが見えないところに飛んでしまう
@@ -70,13 +69,10 @@ namespace 学科マスタメンテナンス
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                var Message = ex.Message;
-                MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + Message, "学生管理システム");
+                MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + ex.Message, "学生管理システム");
                 // With the connection unopened, both buttons stay disabled so no handler uses it.
                 Button1.Enabled = false;
                 Button2.Enabled = false;
-                ProjectData.ClearProjectError();
             }
         }
 
@@ -102,18 +98,18 @@ namespace 学科マスタメンテナンス
                 // reload. The reader must be closed before each further command on the shared
                 // connection. @gakkaid stays bound throughout, and @g_name is added once in
                 // whichever branch runs.
-                var withBlock = Module1.Cn.CreateCommand();
-                withBlock.CommandText = "SELECT * FROM m_gakka WHERE gakkaid = @gakkaid";
-                withBlock.Parameters.AddWithValue("@gakkaid", TextBox1.Text);
-                SqlDataReader myreader = withBlock.ExecuteReader();
+                var cmd = Module1.Cn.CreateCommand();
+                cmd.CommandText = "SELECT * FROM m_gakka WHERE gakkaid = @gakkaid";
+                cmd.Parameters.AddWithValue("@gakkaid", TextBox1.Text);
+                SqlDataReader myreader = cmd.ExecuteReader();
 
                 // 変更の有無を確認
                 if (myreader.Read())
                 {
                     myreader.Close();
-                    withBlock.CommandText = "UPDATE  m_gakka SET g_name = @g_name WHERE gakkaid = @gakkaid";
-                    withBlock.Parameters.AddWithValue("@g_name", TextBox2.Text);
-                    withBlock.ExecuteNonQuery();
+                    cmd.CommandText = "UPDATE  m_gakka SET g_name = @g_name WHERE gakkaid = @gakkaid";
+                    cmd.Parameters.AddWithValue("@g_name", TextBox2.Text);
+                    cmd.ExecuteNonQuery();
                 }
 
                 // 新規変更をチェック
@@ -121,40 +117,37 @@ namespace 学科マスタメンテナンス
                 {
                     // 新規登録
                     myreader.Close();
-                    withBlock.CommandText = "INSERT INTO m_gakka (gakkaid,g_name) VALUES (@gakkaid, @g_name)";
-                    withBlock.Parameters.AddWithValue("@g_name", TextBox2.Text);
+                    cmd.CommandText = "INSERT INTO m_gakka (gakkaid,g_name) VALUES (@gakkaid, @g_name)";
+                    cmd.Parameters.AddWithValue("@g_name", TextBox2.Text);
                     // Only insert errors, such as a duplicate or oversized ID, are caught and
                     // shown. An update error propagates out of the handler.
                     try
                     {
-                        withBlock.ExecuteNonQuery();
+                        cmd.ExecuteNonQuery();
                     }
                     catch (Exception ex)
                     {
-                        ProjectData.SetProjectError(ex);
-                        var Message = ex.Message;
-                        MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + Message, "データ入力");
-                        ProjectData.ClearProjectError();
+                        MessageBox.Show("次のエラーが発生したため入力できません。" + "\r\n" + ex.Message, "データ入力");
                     }
                 }
 
                 // テーブルを取得
-                withBlock.Dispose();
+                cmd.Dispose();
                 myreader.Close();
                 // The list is reloaded whether the insert succeeded or was reported as failed.
-                withBlock.CommandText = "SELECT * FROM m_gakka";
-                myreader = withBlock.ExecuteReader();
-                withBlock.Dispose();
+                cmd.CommandText = "SELECT * FROM m_gakka";
+                myreader = cmd.ExecuteReader();
+                cmd.Dispose();
 
                 // リストボックスにデータを入れる
-                var lin = string.Empty;
+                var line = string.Empty;
                 ListBox1.Items.Clear();
                 while (myreader.Read())
                 {
-                    lin = "";
-                    lin = lin + myreader["gakkaid"].ToString() + "  ";
-                    lin = lin + myreader["g_name"].ToString();
-                    ListBox1.Items.Add(lin);
+                    line = "";
+                    line = line + myreader["gakkaid"].ToString() + "  ";
+                    line = line + myreader["g_name"].ToString();
+                    ListBox1.Items.Add(line);
                 }
 
                 // データが見えないところに飛んでしまう
@@ -169,27 +162,27 @@ namespace 学科マスタメンテナンス
             // 削除処理
             if (ListBox1.SelectedIndex >= 0)
             {
-                var withBlock = Module1.Cn.CreateCommand();
-                withBlock.CommandText = "DELETE FROM m_gakka WHERE gakkaid = @gakkaid";
+                var cmd = Module1.Cn.CreateCommand();
+                cmd.CommandText = "DELETE FROM m_gakka WHERE gakkaid = @gakkaid";
                 // The row removed is the selected line's ID (its first two characters), even when
                 // TextBox1 was edited since the line was selected.
-                withBlock.Parameters.AddWithValue("@gakkaid", ListBox1.SelectedItem.ToString().Substring(0, 2));
-                withBlock.ExecuteNonQuery();
+                cmd.Parameters.AddWithValue("@gakkaid", ListBox1.SelectedItem.ToString().Substring(0, 2));
+                cmd.ExecuteNonQuery();
 
                 // テーブルを取得
-                withBlock.CommandText = "SELECT * FROM m_gakka";
-                SqlDataReader myreader = withBlock.ExecuteReader();
-                withBlock.Dispose();
+                cmd.CommandText = "SELECT * FROM m_gakka";
+                SqlDataReader myreader = cmd.ExecuteReader();
+                cmd.Dispose();
 
                 // リストボックスにデータを入れる
-                var lin = string.Empty;
+                var line = string.Empty;
                 ListBox1.Items.Clear();
                 while (myreader.Read())
                 {
-                    lin = "";
-                    lin = lin + myreader["gakkaid"].ToString() + "  ";
-                    lin = lin + myreader["g_name"].ToString();
-                    ListBox1.Items.Add(lin);
+                    line = "";
+                    line = line + myreader["gakkaid"].ToString() + "  ";
+                    line = line + myreader["g_name"].ToString();
+                    ListBox1.Items.Add(line);
                 }
 
                 // データが見えないところに飛んでしまう
@@ -215,8 +208,7 @@ namespace 学科マスタメンテナンス
                 // For example, "A1  Nursing" gives ID "A1" and name "Nursing". A line shorter than
                 // 4 characters would throw in Substring.
                 TextBox1.Text = line.Substring(0, 2);      // 左から２桁
-                line = ListBox1.SelectedItem.ToString();
-                TextBox2.Text = line.Substring(4, checked(Strings.Len(line) - 4)); // ５文字目から最後まで
+                TextBox2.Text = line.Substring(4, Strings.Len(line) - 4); // ５文字目から最後まで
             }
         }
 

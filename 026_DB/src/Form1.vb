@@ -72,16 +72,16 @@ Public Class Form1
             Dim HKCU As RegistryKey = Registry.CurrentUser
             ' CreateSubKey opens the key if it already exists, so each save overwrites the
             ' previous values.
-            Dim MozyukuSubKey As RegistryKey = HKCU.CreateSubKey("software\jalmetra\学生管理システム")
-            MozyukuSubKey.SetValue("SQL_IP", TextBox1.Text)
-            MozyukuSubKey.SetValue("SQL_PORT", TextBox3.Text)
-            MozyukuSubKey.SetValue("SQL_USER", TextBox4.Text)
+            Dim regkey As RegistryKey = HKCU.CreateSubKey("software\jalmetra\学生管理システム")
+            regkey.SetValue("SQL_IP", TextBox1.Text)
+            regkey.SetValue("SQL_PORT", TextBox3.Text)
+            regkey.SetValue("SQL_USER", TextBox4.Text)
             ' This key string must match the one passed to DC_password in Form1_Load, or stored
             ' passwords cannot be read back.
-            MozyukuSubKey.SetValue("SQL_PASSWORD", EC_password(TextBox5.Text, "a1b2c3d4e5f6g7"))
-            MozyukuSubKey.SetValue("SQL_DB", TextBox2.Text)
-            MozyukuSubKey.SetValue("SQL_CN", CnString)
-            MozyukuSubKey.Close()
+            regkey.SetValue("SQL_PASSWORD", EC_password(TextBox5.Text, "a1b2c3d4e5f6g7"))
+            regkey.SetValue("SQL_DB", TextBox2.Text)
+            regkey.SetValue("SQL_CN", CnString)
+            regkey.Close()
 
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したためDBに接続できません。" & vbCrLf & ex.Message, "DB接続")
@@ -119,9 +119,9 @@ Public Class Form1
             CnString = CnString & "Password =[**********];"
             CnString = CnString & "initial catalog = master;"
             Dim HKCU As RegistryKey = Registry.CurrentUser
-            Dim MozyukuSubKey As RegistryKey = HKCU.CreateSubKey("software\jalmetra\学生管理システム")
-            MozyukuSubKey.SetValue("SQL_KANRI_CN", CnString)
-            MozyukuSubKey.Close()
+            Dim regkey As RegistryKey = HKCU.CreateSubKey("software\jalmetra\学生管理システム")
+            regkey.SetValue("SQL_KANRI_CN", CnString)
+            regkey.Close()
 
         Catch ex As Exception
             MessageBox.Show("次のエラーが発生したためDBに接続できません。" & vbCrLf & ex.Message, "DB接続")
@@ -138,20 +138,20 @@ Public Class Form1
 
         'レジストリより作業フォルダを取得
         Dim HKCU As RegistryKey = Registry.CurrentUser
-        Dim MozyukuSubKey As RegistryKey
-        MozyukuSubKey = HKCU.OpenSubKey("software\jalmetra\学生管理システム")
+        Dim regkey As RegistryKey
+        regkey = HKCU.OpenSubKey("software\jalmetra\学生管理システム")
         ' With no saved key, the designer defaults stay in the boxes.
-        If Not (MozyukuSubKey Is Nothing) Then
-            TextBox1.Text = MozyukuSubKey.GetValue("SQL_IP")
-            TextBox3.Text = MozyukuSubKey.GetValue("SQL_PORT")
-            TextBox4.Text = MozyukuSubKey.GetValue("SQL_USER")
+        If regkey IsNot Nothing Then
+            TextBox1.Text = regkey.GetValue("SQL_IP")
+            TextBox3.Text = regkey.GetValue("SQL_PORT")
+            TextBox4.Text = regkey.GetValue("SQL_USER")
             ' CStr of a missing value gives an empty string, so absent and empty passwords both
             ' skip decryption.
-            If CStr(MozyukuSubKey.GetValue("SQL_PASSWORD")) <> "" Then
-                TextBox5.Text = DC_password(MozyukuSubKey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
+            If CStr(regkey.GetValue("SQL_PASSWORD")) <> "" Then
+                TextBox5.Text = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             End If
-            TextBox2.Text = MozyukuSubKey.GetValue("SQL_DB")
-            MozyukuSubKey.Close()
+            TextBox2.Text = regkey.GetValue("SQL_DB")
+            regkey.Close()
         End If
 
     End Sub

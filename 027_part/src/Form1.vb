@@ -48,8 +48,8 @@ Public Class Form1
         Try
             Dim RegKey As RegistryKey
             RegKey = Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = DirectCast(RegKey.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(DirectCast(RegKey.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = RegKey.GetValue("SQL_CN")
+            DB_Password = DC_password(RegKey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string contains this literal placeholder, which is replaced by
             ' the value DC_password returns before the connection opens.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

@@ -14,8 +14,8 @@ Public Class Form1
                 "software\jalmetra\学生管理システム")
             ' If the registry key is missing, reg is Nothing and this line throws; the Catch below
             ' reports it and disables file output.
-            DB_Cnnect = CType(reg.GetValue("SQL_CN"), String)
-            DB_Password = DC_password(CType(reg.GetValue("SQL_PASSWORD"), String), "a1b2c3d4e5f6g7")
+            DB_Cnnect = reg.GetValue("SQL_CN")
+            DB_Password = DC_password(reg.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The stored connection string holds a placeholder for the password, which is replaced
             ' with the value from DC_password before Cn uses it.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)

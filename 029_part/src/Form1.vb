@@ -3,17 +3,17 @@ Imports System.Data.SqlClient
 Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim ky As Microsoft.Win32.RegistryKey
+            Dim regkey As Microsoft.Win32.RegistryKey
 
             ' If the key is absent, OpenSubKey returns Nothing and the next line throws. The Catch
             ' then disables saving.
-            ky = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
-            DB_Cnnect = CStr(ky.GetValue("SQL_CN"))
+            regkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\jalmetra\学生管理システム")
+            DB_Cnnect = regkey.GetValue("SQL_CN")
 
-            DB_Password = DC_password(CStr(ky.GetValue("SQL_PASSWORD")), "a1b2c3d4e5f6g7")
+            DB_Password = DC_password(regkey.GetValue("SQL_PASSWORD"), "a1b2c3d4e5f6g7")
             ' The decoded password replaces the placeholder token in the stored connection string.
             DB_Cnnect = DB_Cnnect.Replace("[**********]", DB_Password)
-            ky.Close()
+            regkey.Close()
             Cn.ConnectionString = DB_Cnnect
             Cn.Open() 'データベースのオープン
 
@@ -55,7 +55,6 @@ Public Class Form1
             '何も選択されていない状態にする
             ComboBox4.SelectedIndex = -1
             ComboBox5.SelectedIndex = -1
-            Rd.Close()
 
             ComboBox2.Items.Add(New ComboItem("1", "1"))
             ComboBox2.Items.Add(New ComboItem("2", "2"))
@@ -349,11 +348,11 @@ Public Class Form1
         ' With the default TextMaskFormat, unfilled positions read as spaces. This literal is
         ' therefore the text of a box with nothing typed in.
         If MaskedTextBox1.Text <> "    年  月  日" Then
-            Dim s_kikan As String
-            s_kikan = MaskedTextBox1.Text
+            Dim s_sotsudate As String
+            s_sotsudate = MaskedTextBox1.Text
             Dim i As Integer
             For i = 0 To ListView1.Items.Count - 1
-                ListView1.Items(i).SubItems(4).Text = s_kikan
+                ListView1.Items(i).SubItems(4).Text = s_sotsudate
             Next
         End If
     End Sub
